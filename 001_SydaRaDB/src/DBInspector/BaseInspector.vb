@@ -103,8 +103,8 @@ Namespace DBInspector
 					If Settings.MsAccessWorkgroup = "" Then
 						' The default workgroup path is written back into Settings, so the caller
 						' sees it afterwards. The method throws if that file does not exist.
-						Settings.MsAccessWorkgroup = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Microsoft\Access\System.mdw")
-						If IO.File.Exists(Settings.MsAccessWorkgroup) = False Then Throw New Exception("Please specify the path to your Microsoft Access Workgroup file (*.mdw) using the '-sourceworkgroup' switch")
+						Settings.MsAccessWorkgroup = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Microsoft\Access\System.mdw")
+						If System.IO.File.Exists(Settings.MsAccessWorkgroup) = False Then Throw New Exception("Please specify the path to your Microsoft Access Workgroup file (*.mdw) using the '-sourceworkgroup' switch")
 						Trace.WriteLine("No workgroup file has been specified - using default at " & Settings.MsAccessWorkgroup, "info")
 					End If
 					If Settings.LoadFromSerializedFilePath Then

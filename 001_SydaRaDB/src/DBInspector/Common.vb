@@ -345,6 +345,13 @@ Namespace DBInspector.DBEntities
         ''' is always bracketed. With Owner "dbo" and name "Orders", (True, True) gives
         ''' "[dbo].[Orders]" and (False, True) gives "[dbo].Orders".
         ''' </summary>
+        ''' <summary>The same as Name, so a table can be written T(IncludeSquareBrackets, PrefixOwner).</summary>
+        Default Public ReadOnly Property Item(ByVal IncludeSquareBrackets As Boolean, ByVal PrefixOwner As Boolean) As String
+            Get
+                Return Name(IncludeSquareBrackets, PrefixOwner)
+            End Get
+        End Property
+
         Public Property Name(Optional ByVal IncludeSquareBrackets As Boolean = False, Optional ByVal PrefixOwner As Boolean = False) As String
             Get
                 Dim N As String = _Name

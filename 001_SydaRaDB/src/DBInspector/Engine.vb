@@ -113,12 +113,12 @@ Namespace DBInspector
         ''' CurrentProfile. Every command is followed by a blank line and GO.
         ''' </summary>
         Private Sub ScriptSql(ByVal Inspector As BaseInspector, ByVal FileName As String)
-            Dim sw As IO.StreamWriter
+            Dim sw As System.IO.StreamWriter
             Dim Path As String
 
             Try
                 Path = System.IO.Path.GetDirectoryName(FileName)
-                If Not IO.Directory.Exists(Path) Then IO.Directory.CreateDirectory(Path)
+                If Not System.IO.Directory.Exists(Path) Then System.IO.Directory.CreateDirectory(Path)
             Catch ex As Exception
                 Throw New Exception("The path '" + Path + "' could not be created. Please try creating manually, then return to the Script Wizard")
             End Try
@@ -128,7 +128,7 @@ Namespace DBInspector
 
             Try
                 ' Replaces any existing file of that name.
-                sw = IO.File.CreateText(FileName)
+                sw = System.IO.File.CreateText(FileName)
                 If sCommentStart <> "" Then
                     sw.WriteLine(sCommentStart)
                     sw.WriteLine(Me.CurrentProfile.Name + vbCrLf + Date.Now.ToString("d MMM yyyy, h:mm tt"))

@@ -213,7 +213,7 @@ Namespace DBInspector
 
                 If DestCol.HasDefault Then
                     'MS Server won't let you change a column with a default constraing. First remove its constraint than modify its type
-                    sql = "ALTER TABLE " & T.Name(True, True) & " DROP CONSTRAINT " & DestCol.ConstraintName(False)
+                    sql = "ALTER TABLE " & T.Name(True, True) & " DROP CONSTRAINT " & DestCol.DefaultConstraintName(False)
                     SqlCmd.SQL.Add(sql)
                 End If
 
@@ -235,7 +235,7 @@ Namespace DBInspector
 
                 If SourceCol.HasDefault Then
                     'If the destination column needs to have a default value specified... add it now.
-                    sql = "ALTER TABLE " & T.Name(True, True) & " ADD CONSTRAINT " & SourceCol.ConstraintName(False) & " DEFAULT " & SourceCol.DefaultValue & " FOR " & SourceCol.Name(True)
+                    sql = "ALTER TABLE " & T.Name(True, True) & " ADD CONSTRAINT " & SourceCol.DefaultConstraintName(False) & " DEFAULT " & SourceCol.DefaultValue & " FOR " & SourceCol.Name(True)
                     SqlCmd.SQL.Add(sql)
                 End If
             Catch ex As Exception

@@ -15,6 +15,8 @@ Namespace DBInspector.DBEntities
         [INTEGER] = 5
         [DOUBLE] = 5
         [CHAR] = 4
+        [String] = 4
+        Memo = 2
     End Enum
 
 End Namespace
