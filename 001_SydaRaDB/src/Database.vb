@@ -1,5 +1,5 @@
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Legacy Access helper. All state is Shared, so one path and one cached connection serve the

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class MSExcel
     Inherits OleDbDatabase
@@ -17,7 +17,7 @@ Public Class MSExcel
     End Property
 
     Public Overrides Function db_GetTables() As DataTable
-        Dim dt As DataTable = CType(DBConn(), OleDbConnection).GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "Table"})
+        Dim dt As DataTable = CType(DBConn(), OleDbConnection).GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "Table"})
         Dim ret As New DataTable
         ret.Columns.Add("ownername")
         ret.Columns.Add("tablename")

@@ -1,5 +1,5 @@
 Imports SydaRa.DB.DBInspector.DBEntities
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' OLE DB implementation of the BaseDatabase members. The table and column-type queries assume

@@ -447,7 +447,7 @@ Module [Global]
             ' A missing setting comes back as "#error#" and a failed read leaves the string empty.
             ' Neither parses at 401, so both become version 0.0, which any app version above 0.0
             ' treats as needing a database upgrade.
-            DBVersionStr = SettingsDB.GetDBSetting(Database, SettingsDB.SettingNames.DBVersion, "#error#")
+            DBVersionStr = SettingsDB.GetDBSetting(Database, SettingsDB.SettingNames.ApplicationVersion, "#error#")
         Catch ex As Exception
             DBVersionStr = ""
         Finally

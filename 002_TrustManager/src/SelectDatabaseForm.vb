@@ -105,7 +105,7 @@ Public Class SelectDatabaseForm
                 DB.OpenConnection()
                 ' The "#error#" default cannot be parsed by Version, so a missing setting ends in
                 ' the catch below with ValidFile False.
-                DBVersionString = TrustsDB.SettingsDB.GetDBSetting(DB, TrustsDB.SettingsDB.SettingNames.DatabaseVersion, "#error#")
+                DBVersionString = TrustsDB.SettingsDB.GetDBSetting(DB, TrustsDB.SettingsDB.SettingNames.ApplicationVersion, "#error#")
 
                 AppVersion = New Version(DBVersionString)
             Catch ex As Exception
@@ -414,7 +414,7 @@ Public Class SelectDatabaseForm
                 Try
                     ' Stores "major.minor" of the application, the same form GetDatabaseVersion
                     ' parses and compares.
-                    TrustsDB.SettingsDB.UpdateSetting(DB, TrustsDB.SettingsDB.SettingNames.DatabaseVersion, Application.ProductVersion.Split(".")(0) & "." & Application.ProductVersion.Split(".")(1))
+                    TrustsDB.SettingsDB.UpdateSetting(DB, TrustsDB.SettingsDB.SettingNames.ApplicationVersion, Application.ProductVersion.Split(".")(0) & "." & Application.ProductVersion.Split(".")(1))
                 Catch ex As Exception
                     Throw New Exception("The upgrade was successful, however the new version number could not be set: " & ex.Message)
                 End Try

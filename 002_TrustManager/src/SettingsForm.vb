@@ -145,7 +145,7 @@ SetFont:
                     Dim storedVersion As String
                     ' The "#error#" default makes New Version throw when no version is stored.
                     ' That lands in the Catch below, which only traces it.
-                    storedVersion = SettingsDB.GetDBSetting(Database, SettingsDB.SettingNames.Version, "#error#")
+                    storedVersion = SettingsDB.GetDBSetting(Database, SettingsDB.SettingNames.ApplicationVersion, "#error#")
 
                     Dim StoredDBVersion As New Version(storedVersion)
 

@@ -1,5 +1,5 @@
 Imports SydaRa.DB
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class DocumentDB
 

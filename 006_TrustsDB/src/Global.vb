@@ -97,4 +97,20 @@ Public Module [Global]
     Return sb.ToString
   End Function
 
+  ''' <summary>A command on the database's connection, its ? placeholders bound to Values in order.</summary>
+  Friend Function NewCommand(ByVal Database As SydaRa.DB.MSAccess, ByVal SQL As String, ByVal ParamArray Values() As Object) As OleDb.OleDbCommand
+    Dim Command As New OleDb.OleDbCommand(SQL, Database.DBConn)
+    For Each Value As Object In Values
+      Command.Parameters.AddWithValue("?", Value)
+    Next
+    Return Command
+  End Function
+
+  Friend Function FillTable(ByVal Command As OleDb.OleDbCommand) As DataTable
+    Dim Table As New DataTable
+    Dim Adapter As New OleDb.OleDbDataAdapter(Command)
+    Adapter.Fill(Table)
+    Return Table
+  End Function
+
 End Module

@@ -408,6 +408,7 @@ Public Class PersonDB
         Beneficiary = 0
         Settlor = 1
         Trustee = 2
+        Client = 3
     End Enum
 
 End Class

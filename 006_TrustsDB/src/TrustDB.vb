@@ -798,8 +798,8 @@ Public Class TrustDB
         DU.AddField("TrustID", TrustID, True)
         DU.AddField("ItemDescription", Description)
         DU.AddField("WhenCreated", WhenCreated, "yyyy MM d HH:mm:ss")
-        DU.AddField("ItemValueForPerson1", ItemValueForPerson1, True)
-        DU.AddField("ItemValueForPerson2", ItemValueForPerson2, True)
+        DU.AddField("ItemValueForPerson1", ItemValueForPerson1, False)
+        DU.AddField("ItemValueForPerson2", ItemValueForPerson2, False)
         Database.RunSQL(DU.InsertSQL)
 
         'Update the trust last edited date

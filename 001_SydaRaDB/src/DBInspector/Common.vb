@@ -1,5 +1,5 @@
 Imports SydaRa.Text
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.Common
 Imports SydaRa.IO
 Imports SydaRa.DB.DBInspector.DBEntities

@@ -1,0 +1,54 @@
+Imports System.Xml
+
+Namespace Forms
+    ''' <summary>
+    ''' Named settings kept in an XML file at PathToSettingsFile. Keys are enum members, stored by
+    ''' name. A missing file, key or path gives the default.
+    ''' </summary>
+    Public Class Settings
+        Private _PathToSettingsFile As String = ""
+        Private Values As Dictionary(Of String, String)
+
+        Public Property PathToSettingsFile() As String
+            Get
+                Return _PathToSettingsFile
+            End Get
+            Set(ByVal Value As String)
+                _PathToSettingsFile = Conversion.ToText(Value)
+                Values = Nothing
+            End Set
+        End Property
+
+        Public Function GetSetting(ByVal Key As [Enum], Optional ByVal DefaultValue As String = "") As String
+            Dim Value As String = Nothing
+            If Load().TryGetValue(Key.ToString(), Value) Then Return Value
+            Return DefaultValue
+        End Function
+
+        Public Sub SetSetting(ByVal Key As [Enum], ByVal Value As String)
+            Load()(Key.ToString()) = Conversion.ToText(Value)
+            If _PathToSettingsFile = "" Then Exit Sub
+            Dim Doc As New XmlDocument
+            Dim Root As XmlElement = Doc.AppendChild(Doc.CreateElement("settings"))
+            For Each Pair As KeyValuePair(Of String, String) In Values
+                Dim Setting As XmlElement = Root.AppendChild(Doc.CreateElement("setting"))
+                Setting.SetAttribute("name", Pair.Key)
+                Setting.InnerText = Pair.Value
+            Next
+            Doc.Save(_PathToSettingsFile)
+        End Sub
+
+        Private Function Load() As Dictionary(Of String, String)
+            If Values IsNot Nothing Then Return Values
+            Values = New Dictionary(Of String, String)
+            If _PathToSettingsFile <> "" AndAlso System.IO.File.Exists(_PathToSettingsFile) Then
+                Dim Doc As New XmlDocument
+                Doc.Load(_PathToSettingsFile)
+                For Each Setting As XmlElement In Doc.DocumentElement.SelectNodes("setting")
+                    Values(Setting.GetAttribute("name")) = Setting.InnerText
+                Next
+            End If
+            Return Values
+        End Function
+    End Class
+End Namespace
