@@ -150,12 +150,12 @@ Public Class SetBindings
 
         Try
             ' The "All Bindings" list uses the General type, while the General tab uses OtherInfo.
-            Me.LstAllBindings.BindData(TrustReports.CustomReports.DatabaseParser.BindingTypes.General)
+            Me.LstAllBindings.BindData(TrustReports.CustomReports.DatabaseParser.BindingTypes.None)
             Me.LstTrust.BindData(DatabaseParser.BindingTypes.Trust)
             Me.LstClient1.BindData(DatabaseParser.BindingTypes.Client1)
             Me.LstClient2.BindData(DatabaseParser.BindingTypes.Client2)
-            Me.LstGiftings.BindData(DatabaseParser.BindingTypes.Giftings)
-            Me.LstGeneral.BindData(DatabaseParser.BindingTypes.OtherInfo)
+            Me.LstGiftings.BindData(DatabaseParser.BindingTypes.Gift)
+            Me.LstGeneral.BindData(DatabaseParser.BindingTypes.General)
         Catch Ex As Exception
             MsgBox("The available bindings could not be loaded. Please contact Fernbrook Systems", MsgBoxStyle.OkOnly, "Trust Manager")
             Exit Sub
@@ -308,7 +308,7 @@ Public Class SetBindings
     ''' </summary>
     Private Sub SetBindingExamples()
         'Now parse
-        Dim ExampleParser As New DatabaseParser(Me.ExampleTrust, Me.ExampleClient1, Me.ExampleClient2, Me.ExampleGifting, Date.Now, TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.TrustSolicitor, ""), TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.TrustName, ""))
+        Dim ExampleParser As New DatabaseParser(Me.ExampleTrust, Me.ExampleClient1, Me.ExampleClient2, Me.ExampleGifting, Date.Now, TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.CompanyName, ""), TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.CompanyAddress, ""))
         Try
             ' The connection is closed in Finally even when parsing fails. Errors are rethrown
             ' with context for SetExamples to show.

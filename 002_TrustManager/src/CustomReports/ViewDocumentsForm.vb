@@ -191,11 +191,11 @@ Public Class ViewDocumentsForm
             Dim Itm As New ListViewItem
             Itm.Tag = DocType
             Select Case DocType
-                Case WordDocument.BindMultipleDocumentTypes.CreateFileForEachClient
+                Case WordDocument.BindMultipleDocumentTypes.Always
                     Itm.Text = "Always create a copy of this document for each client in the Trust"
-                Case WordDocument.BindMultipleDocumentTypes.CreateFileForEachClientExceptJointAddress
+                Case WordDocument.BindMultipleDocumentTypes.IfAddressesAreDifferent
                     Itm.Text = "Only create seperate documents for each client if their addresses are different. Otherwise combine the information on to one document, addressed to both clients"
-                Case WordDocument.BindMultipleDocumentTypes.CreateOnlyOneFileRegardlessOfTheNumberOfTrustClients
+                Case WordDocument.BindMultipleDocumentTypes.OnlyClient1
                     Itm.Text = "Only ever generate one copy of this document"
                 Case Else : Itm.Text = DocType.ToString
             End Select

@@ -200,7 +200,7 @@ Namespace CustomReports
         Get
             'Get or Create the template documents directory
             Dim Folder As IO.DirectoryInfo
-            Dim TemplateFolder As String = TrustsDB.[Global].LocalSettings.GetSetting(TrustsDB.[Global].LocalSettingType.TemplatesDirectory, "")
+            Dim TemplateFolder As String = TrustsDB.[Global].LocalSettings.GetSetting(TrustsDB.[Global].LocalSettingType.DatabasePath, "")
             If TemplateFolder <> "" Then
                 ' The setting's parent folder is used. For example, "C:\Data\Trusts.mdb" gives
                 ' "C:\Data", and then "C:\Data\DocumentTemplates" below.
