@@ -13,7 +13,7 @@ Partial Class AddPersonToTrustForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents LblHeading As SydaRa.Forms.BaseLabel
+    Friend WithEvents LblHeading As BaseLabel
     Friend WithEvents BaseLabel2 As BaseLabel
     Friend WithEvents BtnCreate As BaseLinkLabel
     Friend WithEvents BaseLabel3 As BaseLabel
@@ -27,14 +27,14 @@ Partial Class AddPersonToTrustForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(AddPersonToTrustForm))
-        Me.LblHeading = New SydaRa.Forms.BaseLabel
-        Me.BaseLabel2 = New SydaRa.Forms.BaseLabel
-        Me.BtnCreate = New SydaRa.Forms.BaseLinkLabel
-        Me.BaseLabel3 = New SydaRa.Forms.BaseLabel
-        Me.DrpExisting = New SydaRa.Forms.BaseComboBox
-        Me.BtnSelectExisting = New SydaRa.Forms.BaseLinkLabel
-        Me.BaseLabel4 = New SydaRa.Forms.BaseLabel
-        Me.BtnNoSelection = New SydaRa.Forms.BaseLinkLabel
+        Me.LblHeading = New BaseLabel
+        Me.BaseLabel2 = New BaseLabel
+        Me.BtnCreate = New BaseLinkLabel
+        Me.BaseLabel3 = New BaseLabel
+        Me.DrpExisting = New BaseComboBox
+        Me.BtnSelectExisting = New BaseLinkLabel
+        Me.BaseLabel4 = New BaseLabel
+        Me.BtnNoSelection = New BaseLinkLabel
         Me.SuspendLayout()
         '
         'LblHeading

@@ -72,13 +72,13 @@ Public Class AddTasksForm
                         ' gives 28 Feb 2014.
                         Select Case ThisDate
                             Case AlertDB.AlertTypes.Interview
-                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.InterviewTimeDaysNormal, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
+                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DaysBeforeNextMeeting, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
                             Case AlertDB.AlertTypes.PatientCall
-                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.PatientCallTimeDays, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
+                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DaysBeforeRemindingDocumentationFollowup, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
                             Case AlertDB.AlertTypes.InvestigateTrust
-                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.TrusteeSearchDays, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
+                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DaysBeforeGiftProcessing, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
                             Case AlertDB.AlertTypes.ForwardMental
-                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.TrusteeSearchDays, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
+                                NewItem.Text = DateAdd(DateInterval.Day, SydaRa.Conversion.ToInteger(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DaysBeforeGiftProcessing, "")), ThisReport.DocumentDate).ToString("d MMM yyyy")
                             Case AlertDB.AlertTypes.BreachOfTrust
                                 NewItem.Text = ThisReport.DocumentDate.ToString("d MMM yyyy")
                             Case Else

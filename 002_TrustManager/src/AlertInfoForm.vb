@@ -43,7 +43,7 @@ Public Class AlertInfoForm
         LstAlerts.ColumnTypes(1) = SydaRa.Forms.Controls.ListView.ColumnType.Text
         LstAlerts.ColumnTypes(2) = SydaRa.Forms.Controls.ListView.ColumnType.Date
         ChkDoNotShowToday.Checked = DoNotShowAlertsAgainThisSession
-        ChkNeverShowAlerts.Checked = Not SydaRa.Conversion.ToBoolean(TrustsDB.[Global].LocalSettings.GetSetting(TrustsDB.[Global].LocalSettingType.ShowTrustAlerts, "True"))
+        ChkNeverShowAlerts.Checked = Not SydaRa.Conversion.ToBoolean(TrustsDB.[Global].LocalSettings.GetSetting(TrustsDB.[Global].LocalSettingType.ShowNotifications, "True"))
         IsLoaded = True
     End Sub
     ''' <summary>
@@ -437,7 +437,7 @@ Public Class AlertInfoForm
         If IsLoaded = False Then Exit Sub
         ' The setting stores whether alerts are shown, so it is the checkbox value inverted.
         ' Load reads it with a default of "True".
-        TrustsDB.[Global].LocalSettings.SetSetting(TrustsDB.[Global].LocalSettingType.ShowTrustAlerts, (Not ChkNeverShowAlerts.Checked).ToString)
+        TrustsDB.[Global].LocalSettings.SetSetting(TrustsDB.[Global].LocalSettingType.ShowNotifications, (Not ChkNeverShowAlerts.Checked).ToString)
         If ChkNeverShowAlerts.Checked Then Close()
     End Sub
 

@@ -11,7 +11,7 @@ Partial Class ConsoleForm2
         If disposing Then
             Try
                 If SaveSettingsOnClose Then
-                    TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.ViewMode, CurrentConsoleView.ToString())
+                    TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.StartupConsoleView, CurrentConsoleView.ToString())
                 End If
             Catch
             End Try

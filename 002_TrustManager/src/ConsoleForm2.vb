@@ -1,6 +1,5 @@
 Imports TrustsDB
 Imports SydaRa.Forms
-Imports SydaRa.IO
 Imports System.Data.SqlClient
 Imports SydaRa.Objects
 Imports SydaRa.DB
@@ -75,7 +74,7 @@ Partial Public Class ConsoleForm2
             Trace.WriteLine(ex.ToString())
         End Try
 
-        Dim DBName As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DatabaseFile, "")
+        Dim DBName As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DatabasePath, "")
         ' An empty setting means no database is configured, and the console closes with the same
         ' message as for a missing file.
         If DBName <> "" Then
@@ -104,7 +103,7 @@ Partial Public Class ConsoleForm2
         ' set up screen configuration
         Try
             ' set to last state
-            Dim sConsole As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.ViewMode, "")
+            Dim sConsole As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.StartupConsoleView, "")
             If sConsole <> "" Then
                 ' If the stored text is not a member name, Parse throws. The Catch below then
                 ' skips the Select and BindDocumentsMenu, so no view is shown and the Documents

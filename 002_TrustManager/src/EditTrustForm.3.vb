@@ -221,7 +221,7 @@ Partial Public Class EditTrustForm
                 Then DTPAccountBalanceDate.Value = New Date(Date.Now.Year + 1, 3, 31) _
                 Else DTPAccountBalanceDate.Value = New Date(Date.Now.Year, 3, 31)
                 ' Defaults to the person stored by the last successful Save.
-                Admin.SetDropDown(DrpCreatedBy, TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.PreferredPersonID, ""), "PersonID")
+                Admin.SetDropDown(DrpCreatedBy, TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.CurrentUserPersonID, ""), "PersonID")
             End If
 
             ' Show correct layout
@@ -460,7 +460,7 @@ Partial Public Class EditTrustForm
             End If
         Else
             ' Create an Alert for a new Trust if the setting asks for it
-            Create = Conversion.ToBoolean(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.AutoAddMeeting, "True"))
+            Create = Conversion.ToBoolean(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.AutomaticallyCreateFirstTask, "True"))
         End If
 
         ' Get any dates for Wills etc
@@ -514,7 +514,7 @@ Partial Public Class EditTrustForm
             End If
 
             ' Store the preferred ID of the person that created the Trust
-            TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.PreferredPersonID, GivenToPersonID.ToString)
+            TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.CurrentUserPersonID, GivenToPersonID.ToString)
 
             ' Success
             Save = True

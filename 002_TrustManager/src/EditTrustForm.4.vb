@@ -13,10 +13,6 @@ Partial Public Class EditTrustForm
     ''' </summary>
     Private Const CLIENT_SELECT_PROMPT As String = "Click here to specify"
 
-    ''' <summary>
-    ''' False makes closing ask whether to save. Every change handler here sets it to False.
-    ''' </summary>
-    Public Property IsSaved As Boolean
 
 #End Region
 
@@ -297,10 +293,10 @@ Partial Public Class EditTrustForm
         ' form open.
         If Not IsSaved Then
             Select Case (MessageBox.ShowMessage("Save changes?", MessageBox.Buttons.YesNoCancel, Nothing))
-                Case SydaRa.Forms.MessageBox.MsgResult.Yes
+                Case MessageBox.MsgResult.Yes
                     If Not Save() Then e.Cancel = True
-                Case SydaRa.Forms.MessageBox.MsgResult.No
-                Case SydaRa.Forms.MessageBox.MsgResult.Cancel
+                Case MessageBox.MsgResult.No
+                Case MessageBox.MsgResult.Cancel
                     e.Cancel = True
             End Select
         End If
@@ -569,6 +565,73 @@ Partial Public Class EditTrustForm
         Catch ex As Exception
             Exit Sub
         End Try
+    End Sub
+
+    ''' <summary>No partner (0), a second client (1) or the partner's own Trust (2): the matching panel shows.</summary>
+    Private Sub DrpPartnerType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DrpPartnerType.SelectedIndexChanged
+        PHPartnerDetails.Visible = (DrpPartnerType.SelectedIndex = 1)
+        PHSelectPartnerTrust.Visible = (DrpPartnerType.SelectedIndex = 2)
+        IsSaved = False
+    End Sub
+
+    ''' <summary>A key date is kept only while its box is ticked, so its date picker is enabled with it.</summary>
+    Private Sub SetKeyDate(ByVal Chk As CheckBox, ByVal DTP As DateTimePicker)
+        DTP.Enabled = Chk.Checked
+        IsSaved = False
+    End Sub
+
+    Private Sub ChkClient1Will_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkClient1Will.CheckedChanged
+        SetKeyDate(ChkClient1Will, DTPLastWillDatedClient1)
+    End Sub
+
+    Private Sub ChkClient2Will_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkClient2Will.CheckedChanged
+        SetKeyDate(ChkClient2Will, DTPLastWillDatedClient2)
+    End Sub
+
+    Private Sub ChkClient1EPA_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkClient1EPA.CheckedChanged
+        SetKeyDate(ChkClient1EPA, DTPWillPOAClient1)
+    End Sub
+
+    Private Sub ChkClient2EPA_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkClient2EPA.CheckedChanged
+        SetKeyDate(ChkClient2EPA, DTPWillPOAClient2)
+    End Sub
+
+    Private Sub ChkMemOfWishes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkMemOfWishes.CheckedChanged
+        SetKeyDate(ChkMemOfWishes, DTPWillWishes)
+    End Sub
+
+    ''' <summary>Chooses the Trust that belongs to this client's partner.</summary>
+    Private Sub BtnEditPartnerTrust_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles BtnEditPartnerTrust.LinkClicked
+        Using F As New SearchTrustForm
+            F.ShowDialog()
+            If Not F.TrustWasSelected Then Exit Sub
+            If F.SelectedTrustID = TrustID Then
+                MessageBox.ShowMessage("Please select the Trust that belongs to this client's partner", MessageBox.Buttons.Yes, Nothing)
+                Exit Sub
+            End If
+            PartnerTrustID = F.SelectedTrustID
+        End Using
+        BindPartnerTrust()
+        IsSaved = False
+    End Sub
+
+    ''' <summary>Chooses the partner's Trust when there is none yet, otherwise opens it.</summary>
+    Private Sub BtnSelectMirrorTrust_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles BtnSelectMirrorTrust.LinkClicked
+        If PartnerTrustID = 0 Then
+            BtnEditPartnerTrust_LinkClicked(Nothing, Nothing)
+        Else
+            RaiseEvent RequestEditTrust(PartnerTrustID, 0)
+        End If
+    End Sub
+
+    ''' <summary>Prints the transactions summary, saving the Trust first when it has changed.</summary>
+    Private Sub CtlTrustItems_PrintItems() Handles CtlTrustItems.PrintItems
+        If Not IsSaved AndAlso Not Save() Then Exit Sub
+        RaiseEvent PrintTransactionSummary(TrustID)
+    End Sub
+
+    Private Sub OnEditClientForm_RequestEditTrust(ByVal TrustID As Integer, ByVal PersonID As Integer)
+        RaiseEvent RequestEditTrust(TrustID, PersonID)
     End Sub
 
 #End Region

@@ -48,6 +48,10 @@ Partial Public Class EditTrustForm
     ''' </summary>
     Private _IsSaved As Boolean = True
 #Region "Event Declarations"
+    Public Delegate Sub TrustChangedEventHandler(ByVal TrustID As Integer)
+    Public Delegate Sub PrintTransactionSummaryEventHandler(ByVal TrustID As Integer)
+    Public Delegate Sub NotificationsChangedEventHandler(ByVal Days As ArrayList)
+    Public Delegate Sub RequestEditTrustEventHandler(ByVal TrustID As Integer, ByVal PersonID As Integer)
     Public Event TrustChanged As TrustChangedEventHandler
 #End Region
 
@@ -92,8 +96,8 @@ Partial Public Class EditTrustForm
             ' InitializeComponent must run first, because LVAlerts is only created there. Column 0
             ' sorts as text and column 1 as date and time, so notifications can be ordered by date
             ' rather than by the date's text.
-            LVAlerts.ColumnSorts(0) = SydaRa.Forms.Controls.ListView.ColumnType.TextColumn   'Why??
-            LVAlerts.ColumnSorts(1) = SydaRa.Forms.Controls.ListView.ColumnType.DateTimeColumn   'Why??
+            LVAlerts.ColumnTypes(0) = SydaRa.Forms.Controls.ListView.ColumnType.TextColumn   'Why??
+            LVAlerts.ColumnTypes(1) = SydaRa.Forms.Controls.ListView.ColumnType.DateTimeColumn   'Why??
         Catch ex As Exception
             'Hide it in the designer
         End Try

@@ -15,10 +15,10 @@ Partial Class EditTrustItemsControl
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents LblGiftMsg As BaseLabel
-    Friend WithEvents BaseLabel2 As Skin.BaseLabel
-    Friend WithEvents DGItems As Skin.BaseDataGrid
-    Friend WithEvents BaseLabel3 As Skin.BaseLabel
-    Friend WithEvents BaseLabel7 As Skin.BaseLabel
+    Friend WithEvents BaseLabel2 As BaseLabel
+    Friend WithEvents DGItems As BaseDataGrid
+    Friend WithEvents BaseLabel3 As BaseLabel
+    Friend WithEvents BaseLabel7 As BaseLabel
     Friend WithEvents DataGridTableStyle2 As System.Windows.Forms.DataGridTableStyle
     Friend WithEvents ColGiftDesc As System.Windows.Forms.DataGridTextBoxColumn
     Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
@@ -28,43 +28,43 @@ Partial Class EditTrustItemsControl
     Friend WithEvents ColItemValue2 As System.Windows.Forms.DataGridTextBoxColumn
     Friend WithEvents ColGiftValue1 As System.Windows.Forms.DataGridTextBoxColumn
     Friend WithEvents ColGiftValue2 As System.Windows.Forms.DataGridTextBoxColumn
-    Friend WithEvents LblTotalItems2 As Skin.BaseLabel
-    Friend WithEvents LblTotalGifts2 As Skin.BaseLabel
-    Friend WithEvents LblTotalOutstanding2 As Skin.BaseLabel
-    Friend WithEvents LblTotalItems1 As Skin.BaseLabel
-    Friend WithEvents LblTotalGifts1 As Skin.BaseLabel
-    Friend WithEvents LblTotalOutstanding1 As Skin.BaseLabel
+    Friend WithEvents LblTotalItems2 As BaseLabel
+    Friend WithEvents LblTotalGifts2 As BaseLabel
+    Friend WithEvents LblTotalOutstanding2 As BaseLabel
+    Friend WithEvents LblTotalItems1 As BaseLabel
+    Friend WithEvents LblTotalGifts1 As BaseLabel
+    Friend WithEvents LblTotalOutstanding1 As BaseLabel
     Friend WithEvents ColItemWhenCreated As TrustManager.DataGridTimePickerColumn
     Friend WithEvents ColGiftWhenCreated As TrustManager.DataGridTimePickerColumn
-    Friend WithEvents BtnPrintTransactions As Skin.BaseButton
+    Friend WithEvents BtnPrintTransactions As BaseButton
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.BaseLabel2 = New Skin.BaseLabel()
-        Me.DGItems = New Skin.BaseDataGrid()
+        Me.BaseLabel2 = New BaseLabel()
+        Me.DGItems = New BaseDataGrid()
         Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle()
         Me.ColItemWhenCreated = New TrustManager.DataGridTimePickerColumn()
         Me.ColItemDesc = New System.Windows.Forms.DataGridTextBoxColumn()
         Me.ColItemValue1 = New System.Windows.Forms.DataGridTextBoxColumn()
         Me.ColItemValue2 = New System.Windows.Forms.DataGridTextBoxColumn()
-        Me.BaseLabel3 = New Skin.BaseLabel()
-        Me.DGGifts = New Skin.BaseDataGrid()
+        Me.BaseLabel3 = New BaseLabel()
+        Me.DGGifts = New BaseDataGrid()
         Me.DataGridTableStyle2 = New System.Windows.Forms.DataGridTableStyle()
         Me.ColGiftWhenCreated = New TrustManager.DataGridTimePickerColumn()
         Me.ColGiftDesc = New System.Windows.Forms.DataGridTextBoxColumn()
         Me.ColGiftValue1 = New System.Windows.Forms.DataGridTextBoxColumn()
         Me.ColGiftValue2 = New System.Windows.Forms.DataGridTextBoxColumn()
-        Me.LblTotalItems2 = New Skin.BaseLabel()
-        Me.LblTotalGifts2 = New Skin.BaseLabel()
-        Me.LblTotalOutstanding2 = New Skin.BaseLabel()
-        Me.BaseLabel7 = New Skin.BaseLabel()
-        Me.LblTotalItems1 = New Skin.BaseLabel()
-        Me.LblTotalGifts1 = New Skin.BaseLabel()
-        Me.LblTotalOutstanding1 = New Skin.BaseLabel()
-        Me.BtnPrintTransactions = New Skin.BaseButton()
-        Me.LblGiftMsg = New Skin.BaseLabel()
+        Me.LblTotalItems2 = New BaseLabel()
+        Me.LblTotalGifts2 = New BaseLabel()
+        Me.LblTotalOutstanding2 = New BaseLabel()
+        Me.BaseLabel7 = New BaseLabel()
+        Me.LblTotalItems1 = New BaseLabel()
+        Me.LblTotalGifts1 = New BaseLabel()
+        Me.LblTotalOutstanding1 = New BaseLabel()
+        Me.BtnPrintTransactions = New BaseButton()
+        Me.LblGiftMsg = New BaseLabel()
         CType(Me.DGItems, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DGGifts, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()

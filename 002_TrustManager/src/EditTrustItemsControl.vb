@@ -45,7 +45,7 @@ Public Class EditTrustItemsControl
 
             'Calculate how much money each client has  left to contribute to the trust
             'for this gifting year, and display it
-            Dim GiftLimit = SydaRa.Conversion.ToDouble(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.GiftLimit, ""))
+            Dim GiftLimit = SydaRa.Conversion.ToDouble(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DefaultGiftAmount, ""))
             ' A limit of zero or less, or a missing setting, skips the gift message entirely.
             If GiftLimit > 0 Then
                 Try
@@ -108,7 +108,7 @@ Public Class EditTrustItemsControl
 
 
         Catch ex As Exception
-            ShowMessage("There was a problem binding the items for this trust", MessageBox.Buttons.Yes, ex)
+            MessageBox.ShowMessage("There was a problem binding the items for this trust", MessageBox.Buttons.Yes, ex)
         End Try
     End Sub
 
@@ -187,7 +187,7 @@ Public Class EditTrustItemsControl
             End If
 
         Catch ex As Exception
-            ShowMessage("Some items in your Trust could not be bound, and this form may not behave correctly", MessageBox.Buttons.Yes, Nothing)
+            MessageBox.ShowMessage("Some items in your Trust could not be bound, and this form may not behave correctly", MessageBox.Buttons.Yes, Nothing)
         Finally
             [Global].Database.CloseConnection()
         End Try
@@ -276,7 +276,7 @@ Public Class EditTrustItemsControl
                 End If
             Next
         Catch ex As Exception
-            ShowMessage("There was an error calculating the item total", MessageBox.Buttons.Yes, ex)
+            MessageBox.ShowMessage("There was an error calculating the item total", MessageBox.Buttons.Yes, ex)
         End Try
     End Sub
 
@@ -289,7 +289,7 @@ Public Class EditTrustItemsControl
                 End If
             Next
         Catch ex As Exception
-            ShowMessage("There was an error calculating the gifts total", MessageBox.Buttons.Yes, ex)
+            MessageBox.ShowMessage("There was an error calculating the gifts total", MessageBox.Buttons.Yes, ex)
         End Try
 
     End Sub
@@ -319,7 +319,7 @@ Public Class EditTrustItemsControl
             DGGifts.DataSource = Gifts
             IsSaved = True
         Catch ex As Exception
-            ShowMessage("There was an error binding the information", MessageBox.Buttons.Yes, ex)
+            MessageBox.ShowMessage("There was an error binding the information", MessageBox.Buttons.Yes, ex)
         End Try
     End Sub
 
@@ -360,7 +360,7 @@ Public Class EditTrustItemsControl
             GiftsAdapter.Update(Gifts)
             IsSaved = True
         Catch ex As Exception
-            ShowMessage("Your trust items could not be saved: " & ex.Message, MessageBox.Buttons.Yes, ex)
+            MessageBox.ShowMessage("Your trust items could not be saved: " & ex.Message, MessageBox.Buttons.Yes, ex)
             IsSaved = False
         End Try
 

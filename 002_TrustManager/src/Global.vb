@@ -90,14 +90,14 @@ Module [Global]
             LocalSettings.PathToSettingsFile = System.IO.Path.Combine(TrustsDB.GetApplicationPath("Data").FullName, "localsettings.xml")
 
             Try
-                If ToBoolean(LocalSettings.GetSetting(LocalSettingType.KeepMDACUpToDate, "True")) Then
+                If ToBoolean(LocalSettings.GetSetting(LocalSettingType.PromptMDAC, "True")) Then
                     'Check for MDAC
                     FrmStartup.Message = "Checking for required components..."
                     If Not MDACInstalled() Then
                         Dim MDACForm As New SydaRa.Forms.MDACPromptForm("Trust Manager")
                         MDACForm.ShowDialog()
                         If MDACForm.NeverShowPromptAgain Then
-                            LocalSettings.SetSetting(LocalSettingType.KeepMDACUpToDate, "False")
+                            LocalSettings.SetSetting(LocalSettingType.PromptMDAC, "False")
                         End If
                     End If
                 End If
@@ -247,7 +247,7 @@ Module [Global]
             End If
 
             'All tests pass. Activate User-Interface
-            If ToBoolean(LocalSettings.GetSetting(LocalSettingType.ShowConsoleOnStartUp, "")) Then ShowConsole()
+            If ToBoolean(LocalSettings.GetSetting(LocalSettingType.ShowConsoleAtStartup, "")) Then ShowConsole()
 
         Finally
             FrmStartup.Message = "Thank you for using Trust Manager!"
@@ -259,8 +259,8 @@ Module [Global]
             ' Always False, so the balloon depends only on the two settings below.
             Dim ShowMessages As Boolean = False
 
-            If Not ShowMessages And Not ToBoolean(LocalSettings.GetSetting(LocalSettingType.ShowConsoleOnStartUp, "")) _
-             AndAlso ToBoolean(LocalSettings.GetSetting(LocalSettingType.WelcomeMessage, "True")) Then
+            If Not ShowMessages And Not ToBoolean(LocalSettings.GetSetting(LocalSettingType.ShowConsoleAtStartup, "")) _
+             AndAlso ToBoolean(LocalSettings.GetSetting(LocalSettingType.ShowWelcomeMsg, "True")) Then
                 'Show a message to let the user know the application is running in the background
                 Dim SysTrayBalloon As New SydaRa.Forms.SystemTrayBalloon()
                 ' Clicking the balloon turns the welcome message off for good.
@@ -280,7 +280,7 @@ Module [Global]
     End Sub
 
     Private Sub OnNeverShowWelcomeMessage(ByVal Obj As Object)
-        LocalSettings.SetSetting(LocalSettingType.WelcomeMessage, "False")
+        LocalSettings.SetSetting(LocalSettingType.ShowWelcomeMsg, "False")
     End Sub
 
     Private Sub OnRequestHideTips()
@@ -351,7 +351,7 @@ Module [Global]
         Try
             MyLicense = New TrustManagerLicense.TrustManagerLicenseValidator
             ' EditLicense writes this name back to the settings once a key validates.
-            MyLicense.ExpectedLicensedTo = Settings.GetSetting(SettingType.CurrentUserName)
+            MyLicense.ExpectedLicensedTo = Settings.GetSetting(SettingType.CompanyName)
 
             Dim Reg As New SydaRa.RegistryEditor("TrustManager")
             Dim License As String = Reg.GetKey(MyLicense.RegistryKey)
@@ -383,7 +383,7 @@ Module [Global]
             EnterKeyForm.ShowDialog()
 
             If MyLicense.IsValid AndAlso EnterKeyForm IsNot Nothing Then
-                Settings.SetSetting(SettingType.CurrentUserName, MyLicense.ExpectedLicensedTo)
+                Settings.SetSetting(SettingType.CompanyName, MyLicense.ExpectedLicensedTo)
             End If
             ' Reads the key again from the registry so MyLicense reflects what the form saved.
             LoadLicense()
@@ -414,15 +414,15 @@ Module [Global]
         Dim Msg As String
         Msg = TrustsDB.CheckSettings( _
          IsNetworkInstall, _
-         LocalSettings.GetSetting(LocalSettingType.SharedSettingsPath), _
-         Settings.GetSetting(SettingType.PostalAddress), _
-         ToInteger(Settings.GetSetting(SettingType.MileageCharge)), _
-         Settings.GetSetting(SettingType.CurrentUserName), _
-         ToInteger(Settings.GetSetting(SettingType.MaxAccountNumber)), _
-         ToInteger(Settings.GetSetting(SettingType.MaxTrustNumber)), _
-         ToInteger(Settings.GetSetting(SettingType.FinancialYearStartMonth)), _
-         LocalSettings.GetSetting(LocalSettingType.DocumentTemplatePath), _
-         ToInteger(LocalSettings.GetSetting(LocalSettingType.TaskRefreshPeriodInMinutes, "60")) _
+         LocalSettings.GetSetting(LocalSettingType.DatabasePath), _
+         Settings.GetSetting(SettingType.CompanyAddress), _
+         ToInteger(Settings.GetSetting(SettingType.DefaultGiftAmount)), _
+         Settings.GetSetting(SettingType.CompanyName), _
+         ToInteger(Settings.GetSetting(SettingType.DaysBeforeGiftProcessing)), _
+         ToInteger(Settings.GetSetting(SettingType.DaysBeforeNextMeeting)), _
+         ToInteger(Settings.GetSetting(SettingType.DaysBeforeRemindingDocumentationFollowup)), _
+         LocalSettings.GetSetting(LocalSettingType.BackupPath), _
+         ToInteger(LocalSettings.GetSetting(LocalSettingType.AlertIntervalMinutes, "60")) _
         )
         ' A non-empty message means the settings are invalid. The connection is still rebuilt from
         ' whatever path is set.
@@ -537,7 +537,7 @@ Module [Global]
         Try
             Dim DirInfo As DirectoryInfo = TrustsDB.GetApplicationPath("Data")
             DBFindForm = New SelectDatabaseForm(DirInfo.FullName)
-            DBFindForm.DBPath = LocalSettings.GetSetting(LocalSettingType.SharedSettingsPath)
+            DBFindForm.DBPath = LocalSettings.GetSetting(LocalSettingType.DatabasePath)
             DBFindForm.ShowDialog()
             Call InstallSettings()
         Catch ex As Exception
@@ -558,7 +558,7 @@ Module [Global]
         ' A forced display skips both the ShowAlerts setting and the session opt-out.
         If Not ForceDisplay Then
             'Check if the user has elected to show no alerts
-            Str = LocalSettings.GetSetting(LocalSettingType.ShowAlerts, "True")
+            Str = LocalSettings.GetSetting(LocalSettingType.ShowNotifications, "True")
             If Not ToBoolean(Str) Then
                 Exit Sub
             End If
@@ -611,7 +611,7 @@ Module [Global]
                         FrmCalendarAlert.Top = SystemInformation.WorkingArea.Height - FrmCalendarAlert.Height
                     End If
 
-                    If PlaySound And ToBoolean(LocalSettings.GetSetting(LocalSettingType.PlayAlertSound, "")) Then
+                    If PlaySound And ToBoolean(LocalSettings.GetSetting(LocalSettingType.PlaySoundOnAlert, "")) Then
                         Try
                             Dim AlertSoundPath As String = IO.Path.Combine(TrustsDB.GetApplicationPath("Data").FullName, "alert.wav")
                             SydaRa.Sound.Play(AlertSoundPath)
@@ -671,7 +671,7 @@ Module [Global]
                 'Connection has already been closed
             End Try
         End If
-        Dim strDBPath As String = ToText(LocalSettings.GetSetting(LocalSettingType.SharedSettingsPath, "")).ToLower()
+        Dim strDBPath As String = ToText(LocalSettings.GetSetting(LocalSettingType.DatabasePath, ""))
         ' IsNetworkInstall is always False here, so the path is always formatted as a local path.
         If Not IsNetworkInstall Then strDBPath = SydaRa.IO.Path.FormatLocalPath(strDBPath)
 
@@ -686,7 +686,7 @@ Module [Global]
         Dim strDBLogPath As String = strDBPath.ToLower.Replace(".bbd", ".bbw")
         Database = New SydaRa.DB.MSAccess( _
              strDBPath, _
-             strDBLogPath _
+             strDBLogPath, "", "" _
         )
 
     End Sub
@@ -716,7 +716,7 @@ Module [Global]
             SydaRa.Forms.Highlight.HideTips = Not ToBoolean(strShowTips)
 
             Try
-                Dim TimerInterval As Integer = ToInteger(LocalSettings.GetSetting(LocalSettingType.TaskRefreshPeriodInMinutes, "60"))
+                Dim TimerInterval As Integer = ToInteger(LocalSettings.GetSetting(LocalSettingType.AlertIntervalMinutes, "60"))
                 If Not AlertTimer Is Nothing Then
                     AlertTimer.Stop()
                     ' 60 minutes gives 3,600,000 ms.
@@ -768,7 +768,7 @@ Module [Global]
     Public Sub BackupDatabase(ByVal ShowErrors As Boolean)
         Dim DBFileName As String
         Try
-            DBFileName = ToText(LocalSettings.GetSetting(LocalSettingType.SharedSettingsPath, "")).ToLower
+            DBFileName = ToText(LocalSettings.GetSetting(LocalSettingType.DatabasePath, ""))
             Dim DBFile As New IO.FileInfo(DBFileName)
 
             If DBFile.Exists Then
@@ -828,7 +828,7 @@ Module [Global]
     ''' Writes one file as a single zip entry with its size and CRC.
     ''' </summary>
     Private Sub AddFileToZip(ByRef Zip As ICSharpCode.SharpZipLib.Zip.ZipOutputStream, ByVal SourceFileName As String, ByVal ZippedFileName As String)
-        Dim Crc As New ICSharpCode.SharpZipLib.Checksums.Crc32()
+        Dim Crc As New ICSharpCode.SharpZipLib.Checksum.Crc32()
         Dim Buffer() As Byte
 
         Dim Strm As IO.FileStream = IO.File.OpenRead(SourceFileName)
@@ -868,7 +868,7 @@ Module [Global]
 
     Private Sub OnUpdatesChecked()
         ' The current culture formats this date.
-        LocalSettings.SetSetting(LocalSettingType.LastCheckedForUpdates, Date.Now.ToString)
+        LocalSettings.SetSetting(LocalSettingType.WhenUpdatesLastChecked, Date.Now.ToString)
     End Sub
 
     Public Function RunDocumentWizard(ByVal TrustID As Integer, ByVal AlertType As String, ByVal CalendarItemID As Integer) As Boolean
@@ -905,7 +905,7 @@ Module [Global]
     Private Sub FileTrace_LogFull() Handles FileTrace.LogFull
         ' In debug mode a full log is cleared silently. Otherwise the user is offered the upload
         ' form.
-        If ToBoolean(LocalSettings.GetSetting(LocalSettingType.DebugMode)) Then
+        If Not ToBoolean(LocalSettings.GetSetting(LocalSettingType.PromptWhenLogFull, "True")) Then
             Try
                 FileTrace.ClearLog()
             Catch ex As Exception
@@ -917,13 +917,13 @@ Module [Global]
                 TraceForm = New SydaRa.IO.Trace.UploadTraceForm( _
                         FileTrace, _
                         True, _
-                        ToBoolean(LocalSettings.GetSetting(LocalSettingType.DebugMode)) _
+                        Not ToBoolean(LocalSettings.GetSetting(LocalSettingType.PromptWhenLogFull, "True")) _
                 )
                 TraceForm.ShowDialog()
 
                 ' Choosing never to be notified turns on debug mode, so later full logs are
                 ' cleared silently.
-                LocalSettings.SetSetting(LocalSettingType.DebugMode, TraceForm.NeverNotifyErrorLog.ToString)
+                LocalSettings.SetSetting(LocalSettingType.PromptWhenLogFull, (Not TraceForm.NeverNotifyErrorLog).ToString)
             Catch ex As Exception
                 Trace.WriteLine(ex.ToString)
                 MsgBox("There was an error displaying the trace: " & ex.Message)
@@ -992,7 +992,7 @@ Module [Global]
         ' The sender is the AlertTimer itself.
         Dim Timer As Timer = CType(sender, Timer)
         Call CheckForAlerts(False, True)
-        Dim TimerInterval As Integer = ToInteger(LocalSettings.GetSetting(LocalSettingType.TaskRefreshPeriodInMinutes, "60"))
+        Dim TimerInterval As Integer = ToInteger(LocalSettings.GetSetting(LocalSettingType.AlertIntervalMinutes, "60"))
         ' A zero or negative setting falls back to hourly.
         If TimerInterval <= 0 Then TimerInterval = 60
         ' The check runs before the interval is reset, so the next tick uses the current setting.

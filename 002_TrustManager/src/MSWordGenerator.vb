@@ -3,6 +3,13 @@ Imports System.Reflection
 
 Public Class MSWordGenerator
 
+    ''' <summary>
+    ''' Starts Word and applies the template's top-level property and method elements to it.
+    ''' </summary>
+    Public Sub Generate(ByVal Template As XmlDocument)
+        Dim Word As Object = New Microsoft.Office.Interop.Word.Application
+        SetProperties(Word, Template.DocumentElement.SelectNodes("property|method"))
+    End Sub
 
     ''' <summary>
     ''' Applies members described in XML to an object by reflection. A method element is invoked

@@ -27,9 +27,9 @@ Partial Class ManageDocumentHeadersControl
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.LstDocHeaders = New System.Windows.Forms.ListBox
-        Me.BtnDeleteHeaderImage = New SydaRa.Forms.BaseLinkLabel
-        Me.BtnAddHeaderImage = New SydaRa.Forms.BaseLinkLabel
-        Me.BaseLabel23 = New SydaRa.Forms.BaseLabel
+        Me.BtnDeleteHeaderImage = New BaseLinkLabel
+        Me.BtnAddHeaderImage = New BaseLinkLabel
+        Me.BaseLabel23 = New BaseLabel
         Me.SuspendLayout()
         '
         'LstDocHeaders

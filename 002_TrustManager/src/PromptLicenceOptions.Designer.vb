@@ -51,7 +51,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel4.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel4.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel4.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel4.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel4.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel4.Location = New System.Drawing.Point(10, 230)
         Me.BaseLabel4.Name = "BaseLabel4"
         Me.BaseLabel4.Size = New System.Drawing.Size(357, 39)
@@ -67,7 +67,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel5.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel5.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold)
         Me.BaseLabel5.ForeColor = System.Drawing.Color.Gray
-        Me.BaseLabel5.LabelStyle = Global.Skin.LabelStyle.Styles.H3
+        Me.BaseLabel5.LabelStyle = Skin.LabelStyle.Styles.H3
         Me.BaseLabel5.Location = New System.Drawing.Point(10, 209)
         Me.BaseLabel5.Name = "BaseLabel5"
         Me.BaseLabel5.Size = New System.Drawing.Size(367, 25)
@@ -93,7 +93,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel3.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel3.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel3.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel3.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel3.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel3.Location = New System.Drawing.Point(10, 132)
         Me.BaseLabel3.Name = "BaseLabel3"
         Me.BaseLabel3.Size = New System.Drawing.Size(357, 39)
@@ -109,7 +109,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel2.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel2.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold)
         Me.BaseLabel2.ForeColor = System.Drawing.Color.Gray
-        Me.BaseLabel2.LabelStyle = Global.Skin.LabelStyle.Styles.H3
+        Me.BaseLabel2.LabelStyle = Skin.LabelStyle.Styles.H3
         Me.BaseLabel2.Location = New System.Drawing.Point(10, 111)
         Me.BaseLabel2.Name = "BaseLabel2"
         Me.BaseLabel2.Size = New System.Drawing.Size(367, 25)
@@ -124,7 +124,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel1.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel1.Font = New System.Drawing.Font("Arial", 16.0!)
         Me.BaseLabel1.ForeColor = System.Drawing.Color.DimGray
-        Me.BaseLabel1.LabelStyle = Global.Skin.LabelStyle.Styles.H1
+        Me.BaseLabel1.LabelStyle = Skin.LabelStyle.Styles.H1
         Me.BaseLabel1.Location = New System.Drawing.Point(8, 8)
         Me.BaseLabel1.Name = "BaseLabel1"
         Me.BaseLabel1.Size = New System.Drawing.Size(367, 32)
@@ -139,7 +139,7 @@ Partial Class PromptLicenceOptions
         Me.BaseLabel10.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel10.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel10.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel10.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel10.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel10.Location = New System.Drawing.Point(10, 50)
         Me.BaseLabel10.Name = "BaseLabel10"
         Me.BaseLabel10.Size = New System.Drawing.Size(357, 39)

@@ -80,7 +80,7 @@ Public Class ReportsDB
 
     Shared Function GetDocumentRoot() As String
         Dim DirInfo As DirectoryInfo
-        Dim CustomPath As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DocumentsPath, "")
+        Dim CustomPath As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DatabasePath, "")
         If CustomPath <> "" Then
             ' The setting is treated as a file path and only its directory is kept.
             ' "D:\Data\trusts.mdb" becomes "D:\Data".
@@ -107,7 +107,7 @@ Public Class ReportsDB
     ''' </summary>
     Shared Function GetHeaderImageRoot() As String
         Dim DirInfo As DirectoryInfo
-        Dim CustomPath As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DocumentsPath, "")
+        Dim CustomPath As String = TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DatabasePath, "")
         If CustomPath <> "" Then
             DirInfo = New DirectoryInfo(Path.GetDirectoryName(CustomPath))
         Else
@@ -135,7 +135,7 @@ Public Class ReportsDB
             Dim o As New XmlDocument
             ' Font comes from a BBSFont serialized in the settings. Any failure, including an
             ' empty setting that cannot parse, falls back to Times New Roman at 10 pixels.
-            o.LoadXml(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.TrustReportFontDefaults, ""))
+            o.LoadXml(TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DocumentFont, ""))
             sFont = SydaRa.Objects.Serialization.Deserialize(o.ChildNodes(0), GetType(BBSFont))
             Font = sFont.GetFont
         Catch ex As Exception

@@ -240,7 +240,7 @@ Public Class SelectDatabaseForm
                 Return
             End If
 
-            Workgroup = New IO.FileInfo(SourceDB.FullName.ToLower.Replace(".bbd", ".bbw"))
+            Workgroup = New IO.FileInfo(SourceDB.FullName.Replace(".bbd", ".bbw"))
             If Not Workgroup.Exists Then
                 MessageBox.ShowMessage("Trust Manager could not find the template workgroup file. Please reinstall Trust Manager and try again", MessageBox.Buttons.Yes, Nothing)
                 Return
@@ -251,7 +251,7 @@ Public Class SelectDatabaseForm
             ' It is recorded before the workgroup copy, so a failed second copy still leaves the
             ' first file to be removed.
             CreatedFiles.Add(DestDB.FullName)
-            IO.File.Copy(Workgroup.FullName, DestDB.FullName.ToLower.Replace(".bbd", ".bbw"))
+            IO.File.Copy(Workgroup.FullName, DestDB.FullName.Replace(".bbd", ".bbw"))
 
             DBPath = DestDB.FullName
 
@@ -281,7 +281,7 @@ Public Class SelectDatabaseForm
 
                     Dim FI As New IO.FileInfo(Pth)
                     If FI.Exists Then FI.Delete()
-                    FI = New IO.FileInfo(Pth.ToLower.Replace(".bbd", ".bbw"))
+                    FI = New IO.FileInfo(Pth.Replace(".bbd", ".bbw"))
                     If FI.Exists Then FI.Delete()
 
                 End If
@@ -334,10 +334,10 @@ Public Class SelectDatabaseForm
 
         ' Save settings path
         csfile = IO.Path.Combine(IO.Path.GetDirectoryName(DBPath), "settings.xml")
-        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.SettingsPath, csfile)
+        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.SettingsFilePath, csfile)
         ' --- Reload settings with new path ---
         TrustsDB.Global.Settings.PathToSettingsFile = csfile
-        TestValue = TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.BackupPath, "")
+        TestValue = TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.CompanyName, "")
     End Sub
 
 #End Region
@@ -353,10 +353,10 @@ Public Class SelectDatabaseForm
             Dim DB As SydaRa.DB.MSAccess
 
             Dim SourceDB As New IO.FileInfo(DBTemplatePath)
-            Dim SourceWorkgroup As New IO.FileInfo(DBTemplatePath.ToLower.Replace(".bbd", ".bbw"))
+            Dim SourceWorkgroup As New IO.FileInfo(DBTemplatePath.Replace(".bbd", ".bbw"))
 
             Dim DestDB As New IO.FileInfo(DBPath)
-            Dim DestWorkgroup As New IO.FileInfo(DBPath.ToLower.Replace(".bbd", ".bbw"))
+            Dim DestWorkgroup As New IO.FileInfo(DBPath.Replace(".bbd", ".bbw"))
 
             Try
                 If Not DestDB.Exists Then

@@ -48,7 +48,7 @@ Partial Class TreeItem
         Me.LblText.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblText.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.LblText.ForeColor = System.Drawing.Color.DimGray
-        Me.LblText.LabelStyle = SydaRa.Forms.Skin.LabelStyle.Styles.INFO
+        Me.LblText.LabelStyle = Skin.LabelStyle.Styles.INFO
         Me.LblText.Location = New System.Drawing.Point(24, 0)
         Me.LblText.Name = "LblText"
         Me.LblText.Size = New System.Drawing.Size(200, 16)

@@ -60,7 +60,7 @@ Partial Class UploadDocForm
         Me.BaseLabel1.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel1.Font = New System.Drawing.Font("Arial", 16.0!)
         Me.BaseLabel1.ForeColor = System.Drawing.Color.DimGray
-        Me.BaseLabel1.LabelStyle = Global.Skin.LabelStyle.Styles.H1
+        Me.BaseLabel1.LabelStyle = Skin.LabelStyle.Styles.H1
         Me.BaseLabel1.Location = New System.Drawing.Point(8, 8)
         Me.BaseLabel1.Name = "BaseLabel1"
         Me.BaseLabel1.Size = New System.Drawing.Size(368, 32)
@@ -75,7 +75,7 @@ Partial Class UploadDocForm
         Me.LblTrust.BackColor = System.Drawing.Color.Transparent
         Me.LblTrust.Font = New System.Drawing.Font("Arial", 10.0!, System.Drawing.FontStyle.Bold)
         Me.LblTrust.ForeColor = System.Drawing.Color.DimGray
-        Me.LblTrust.LabelStyle = Global.Skin.LabelStyle.Styles.H2
+        Me.LblTrust.LabelStyle = Skin.LabelStyle.Styles.H2
         Me.LblTrust.Location = New System.Drawing.Point(8, 40)
         Me.LblTrust.Name = "LblTrust"
         Me.LblTrust.Size = New System.Drawing.Size(368, 23)
@@ -100,7 +100,7 @@ Partial Class UploadDocForm
         Me.BaseLabel3.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel3.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel3.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel3.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel3.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel3.Location = New System.Drawing.Point(8, 104)
         Me.BaseLabel3.Name = "BaseLabel3"
         Me.BaseLabel3.Size = New System.Drawing.Size(72, 23)
@@ -123,7 +123,7 @@ Partial Class UploadDocForm
         Me.BaseLabel4.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel4.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel4.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel4.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel4.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel4.Location = New System.Drawing.Point(8, 136)
         Me.BaseLabel4.Name = "BaseLabel4"
         Me.BaseLabel4.Size = New System.Drawing.Size(72, 23)
@@ -167,7 +167,7 @@ Partial Class UploadDocForm
         Me.BaseLabel2.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel2.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel2.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel2.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel2.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel2.Location = New System.Drawing.Point(8, 168)
         Me.BaseLabel2.Name = "BaseLabel2"
         Me.BaseLabel2.Size = New System.Drawing.Size(72, 23)
@@ -195,7 +195,7 @@ Partial Class UploadDocForm
         Me.BaseLabel5.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel5.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel5.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel5.LabelStyle = Global.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel5.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel5.Location = New System.Drawing.Point(8, 64)
         Me.BaseLabel5.Name = "BaseLabel5"
         Me.BaseLabel5.Size = New System.Drawing.Size(368, 40)

@@ -14,48 +14,48 @@ Partial Class ViewTrustReportsControl
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents BtnNew As SydaRa.Forms.BaseLinkLabel
-    Friend WithEvents BaseLabel5 As SydaRa.Forms.BaseLabel
-    Friend WithEvents LstReports As SydaRa.Forms.Controls.BaseListView
+    Friend WithEvents BtnNew As BaseLinkLabel
+    Friend WithEvents BaseLabel5 As BaseLabel
+    Friend WithEvents LstReports As BaseListView
     Friend WithEvents PnlSummary As System.Windows.Forms.Panel
     Friend WithEvents LblSelectionDate As System.Windows.Forms.Label
     Friend WithEvents LblSelectionDetail As System.Windows.Forms.Label
-    Friend WithEvents DrpDocType As SydaRa.Forms.Controls.BaseComboBox
+    Friend WithEvents DrpDocType As BaseComboBox
     Friend WithEvents LblSelectionHeading As System.Windows.Forms.Label
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents BtnDelete As SydaRa.Forms.BaseLinkLabel
+    Friend WithEvents BtnDelete As BaseLinkLabel
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents BaseLabel3 As SydaRa.Forms.BaseLabel
-    Friend WithEvents BaseLabel4 As SydaRa.Forms.BaseLabel
+    Friend WithEvents BaseLabel3 As BaseLabel
+    Friend WithEvents BaseLabel4 As BaseLabel
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents PnlFilter As System.Windows.Forms.Panel
-    Friend WithEvents BaseLabel2 As SydaRa.Forms.BaseLabel
-    Friend WithEvents BtnWizard As SydaRa.Forms.BaseLinkLabel
+    Friend WithEvents BaseLabel2 As BaseLabel
+    Friend WithEvents BtnWizard As BaseLinkLabel
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.BtnNew = New SydaRa.Forms.BaseLinkLabel
-        Me.BaseLabel5 = New SydaRa.Forms.BaseLabel
-        Me.LstReports = New SydaRa.Forms.Controls.BaseListView
+        Me.BtnNew = New BaseLinkLabel
+        Me.BaseLabel5 = New BaseLabel
+        Me.LstReports = New BaseListView
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.PnlSummary = New System.Windows.Forms.Panel
         Me.LblSelectionDetail = New System.Windows.Forms.Label
         Me.LblSelectionDate = New System.Windows.Forms.Label
         Me.LblSelectionHeading = New System.Windows.Forms.Label
-        Me.BaseLabel3 = New SydaRa.Forms.BaseLabel
-        Me.BtnDelete = New SydaRa.Forms.BaseLinkLabel
-        Me.DrpDocType = New SydaRa.Forms.Controls.BaseComboBox
+        Me.BaseLabel3 = New BaseLabel
+        Me.BtnDelete = New BaseLinkLabel
+        Me.DrpDocType = New BaseComboBox
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.PnlFilter = New System.Windows.Forms.Panel
         Me.Label1 = New System.Windows.Forms.Label
-        Me.BaseLabel4 = New SydaRa.Forms.BaseLabel
-        Me.BaseLabel2 = New SydaRa.Forms.BaseLabel
-        Me.BtnWizard = New SydaRa.Forms.BaseLinkLabel
+        Me.BaseLabel4 = New BaseLabel
+        Me.BaseLabel2 = New BaseLabel
+        Me.BtnWizard = New BaseLinkLabel
         Me.PnlSummary.SuspendLayout()
         Me.PnlFilter.SuspendLayout()
         Me.SuspendLayout()
@@ -76,7 +76,7 @@ Partial Class ViewTrustReportsControl
         Me.BaseLabel5.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel5.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.BaseLabel5.ForeColor = System.Drawing.Color.Black
-        Me.BaseLabel5.LabelStyle = SydaRa.Skin.LabelStyle.Styles.BODY
+        Me.BaseLabel5.LabelStyle = Skin.LabelStyle.Styles.BODY
         Me.BaseLabel5.Location = New System.Drawing.Point(0, 8)
         Me.BaseLabel5.Name = "BaseLabel5"
         Me.BaseLabel5.Size = New System.Drawing.Size(616, 32)
@@ -164,7 +164,7 @@ Partial Class ViewTrustReportsControl
         Me.BaseLabel3.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel3.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold)
         Me.BaseLabel3.ForeColor = System.Drawing.Color.Gray
-        Me.BaseLabel3.LabelStyle = SydaRa.Skin.LabelStyle.Styles.H3
+        Me.BaseLabel3.LabelStyle = Skin.LabelStyle.Styles.H3
         Me.BaseLabel3.Location = New System.Drawing.Point(8, 136)
         Me.BaseLabel3.Name = "BaseLabel3"
         Me.BaseLabel3.Size = New System.Drawing.Size(212, 24)
@@ -221,7 +221,7 @@ Partial Class ViewTrustReportsControl
         Me.BaseLabel4.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel4.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold)
         Me.BaseLabel4.ForeColor = System.Drawing.Color.Gray
-        Me.BaseLabel4.LabelStyle = SydaRa.Skin.LabelStyle.Styles.H3
+        Me.BaseLabel4.LabelStyle = Skin.LabelStyle.Styles.H3
         Me.BaseLabel4.Location = New System.Drawing.Point(8, 40)
         Me.BaseLabel4.Name = "BaseLabel4"
         Me.BaseLabel4.Size = New System.Drawing.Size(212, 24)
@@ -234,7 +234,7 @@ Partial Class ViewTrustReportsControl
         Me.BaseLabel2.BackColor = System.Drawing.Color.Transparent
         Me.BaseLabel2.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold)
         Me.BaseLabel2.ForeColor = System.Drawing.Color.Gray
-        Me.BaseLabel2.LabelStyle = SydaRa.Skin.LabelStyle.Styles.H3
+        Me.BaseLabel2.LabelStyle = Skin.LabelStyle.Styles.H3
         Me.BaseLabel2.Location = New System.Drawing.Point(240, 40)
         Me.BaseLabel2.Name = "BaseLabel2"
         Me.BaseLabel2.Size = New System.Drawing.Size(304, 24)

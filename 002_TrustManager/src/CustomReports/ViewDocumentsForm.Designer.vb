@@ -44,9 +44,9 @@ Partial Class ViewDocumentsForm
         Me.MIInstallDefaults = New System.Windows.Forms.MenuItem
         Me.MenuItem4 = New System.Windows.Forms.MenuItem
         Me.MMHelp = New System.Windows.Forms.MenuItem
-        Me.TxtDescription = New SydaRa.Forms.BaseTextBox
+        Me.TxtDescription = New BaseTextBox
         Me.Label2 = New System.Windows.Forms.Label
-        Me.TxtName = New SydaRa.Forms.BaseTextBox
+        Me.TxtName = New BaseTextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.ToolBar1 = New System.Windows.Forms.ToolBar
         Me.TBNew = New System.Windows.Forms.ToolBarButton
@@ -59,7 +59,7 @@ Partial Class ViewDocumentsForm
         Me.TBEditWord = New System.Windows.Forms.ToolBarButton
         Me.ToolbarImages = New System.Windows.Forms.ImageList(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.DrpDocumentNumber = New SydaRa.Forms.BaseComboBox
+        Me.DrpDocumentNumber = New BaseComboBox
         Me.TabControl1 = New Crownwood.Magic.Controls.TabControl
         Me.TabTwoClientTemplate = New Crownwood.Magic.Controls.TabPage
         Me.ClientTemplate2 = New TrustManager.CustomReports.SetBindings
@@ -73,7 +73,7 @@ Partial Class ViewDocumentsForm
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.Label5 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
-        Me.LblAlertMsg = New SydaRa.Forms.BaseLabel
+        Me.LblAlertMsg = New BaseLabel
         Me.TabOneClientTemplate = New Crownwood.Magic.Controls.TabPage
         Me.ClientTemplate1 = New TrustManager.CustomReports.SetBindings
         Me.TabTwoClientTemplate.SuspendLayout()
@@ -537,7 +537,7 @@ Partial Class ViewDocumentsForm
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents LblAlertMsg As SydaRa.Forms.BaseLabel
+    Friend WithEvents LblAlertMsg As BaseLabel
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents DrpDocumentNumber As BaseComboBox
     Friend WithEvents TBDelete As System.Windows.Forms.ToolBarButton

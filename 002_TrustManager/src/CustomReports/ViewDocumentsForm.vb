@@ -305,10 +305,10 @@ Public Class ViewDocumentsForm
         Dim ClientB As DataRow
         Dim Trust As DataRow
         Dim Gift As DataRow
-        Dim GiftAdapter As System.Data.OleDb.OleDbDataAdapter
+        Dim GiftAdapter As OleDb.OleDbDataAdapter
         ' A stored ID of 0, or ForceSelection, makes the user pick a trust. The choice is saved to
         ' local settings, so later previews reuse it without asking.
-        Dim TrustID As Integer = Conversion.ToInteger(TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.ExampleTrustIDForDocumentManager, ""))
+        Dim TrustID As Integer = Conversion.ToInteger(TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.DocumentTemplateManagerTrustID, ""))
 
         If TrustID = 0 Or ForceSelection = True Then
             Dim FrmTrustSearch As SearchTrustForm
@@ -325,7 +325,7 @@ Public Class ViewDocumentsForm
                 Exit Sub
             End If
 
-            TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.ExampleTrustIDForDocumentManager, TrustID.ToString)
+            TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.DocumentTemplateManagerTrustID, TrustID.ToString)
         End If
 
 
@@ -601,7 +601,7 @@ Public Class ViewDocumentsForm
             Dim Client1Template As System.IO.FileInfo
             ' A path that FileInfo rejects leaves Client1Template as Nothing, and that file is
             ' skipped.
-            Try : If Me.CurrentDocument.Client1Document.PathToWordTemplate <> "" Then Client1Template = New IO.FileInfo(Me.CurrentDocument.Client1Document.PathToWordTemplate)
+            Try : If Me.CurrentDocument.Client1Document.PathToWordTemplate <> "" Then Client1Template = New System.IO.FileInfo(Me.CurrentDocument.Client1Document.PathToWordTemplate)
             Catch EX As Exception
             End Try
 
@@ -612,7 +612,7 @@ Public Class ViewDocumentsForm
             End Try
 
             Dim Client2Template As System.IO.FileInfo
-            Try : If Me.CurrentDocument.Client2Document.PathToWordTemplate <> "" Then Client2Template = New IO.FileInfo(Me.CurrentDocument.Client2Document.PathToWordTemplate)
+            Try : If Me.CurrentDocument.Client2Document.PathToWordTemplate <> "" Then Client2Template = New System.IO.FileInfo(Me.CurrentDocument.Client2Document.PathToWordTemplate)
             Catch EX As Exception
             End Try
 
@@ -625,7 +625,7 @@ Public Class ViewDocumentsForm
             Dim FileInf As System.IO.FileInfo
             Try
                 If Me.CurrentDocument.PathToSerializedObject <> "" Then
-                    FileInf = New IO.FileInfo(Me.CurrentDocument.PathToSerializedObject)
+                    FileInf = New System.IO.FileInfo(Me.CurrentDocument.PathToSerializedObject)
 
                     If FileInf.Exists Then FileInf.Delete()
 

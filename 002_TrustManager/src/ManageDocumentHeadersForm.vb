@@ -1,0 +1,4 @@
+''' <summary>Hosts ManageDocumentHeadersControl: the header images documents can carry.</summary>
+Public Class ManageDocumentHeadersForm
+    Inherits BaseForm
+End Class

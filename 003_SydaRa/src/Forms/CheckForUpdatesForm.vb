@@ -1,0 +1,63 @@
+Namespace Forms
+    ''' <summary>
+    ''' Checks for a newer version when loaded and shows the result. There is no update service: the
+    ''' latest version is the first line of the file named by the environment variable
+    ''' TRUSTMANAGER_UPDATES_FILE, or else of latest-version.txt in the program's folder.
+    ''' UpdatesChecked is raised when the check succeeds, whatever its result.
+    ''' </summary>
+    Public Class CheckForUpdatesForm
+        Inherits Form
+
+        Public Event UpdatesChecked()
+
+        Private ReadOnly Product As String
+        Private ReadOnly CurrentVersion As String
+        Private LblResult As New Label
+        Private BtnClose As New Button
+
+        Public Sub New(ByVal ProductName As String, ByVal CurrentVersion As String)
+            Me.Product = StrConv(ProductName, VbStrConv.ProperCase)
+            Me.CurrentVersion = CurrentVersion
+            Text = "Check for updates"
+            FormBorderStyle = FormBorderStyle.FixedDialog
+            MaximizeBox = False
+            MinimizeBox = False
+            ShowInTaskbar = False
+            StartPosition = FormStartPosition.CenterScreen
+            ClientSize = New Size(360, 120)
+
+            LblResult.Bounds = New Rectangle(12, 12, 336, 64)
+            LblResult.Text = "Checking for updates..."
+            Controls.Add(LblResult)
+
+            BtnClose.Text = "Close"
+            BtnClose.DialogResult = DialogResult.OK
+            BtnClose.Bounds = New Rectangle(273, 86, 75, 24)
+            Controls.Add(BtnClose)
+            AcceptButton = BtnClose
+            CancelButton = BtnClose
+        End Sub
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            MyBase.OnLoad(e)
+            Dim LatestVersion As Version
+            Try
+                Dim FileName As String = Environment.GetEnvironmentVariable("TRUSTMANAGER_UPDATES_FILE")
+                If FileName = "" Then FileName = System.IO.Path.Combine(Application.StartupPath, "latest-version.txt")
+                Dim Line As String = System.IO.File.ReadAllText(FileName).Trim()
+                If Line.Contains(vbLf) Then Line = Line.Substring(0, Line.IndexOf(vbLf)).Trim()
+                LatestVersion = New Version(Line)
+                If LatestVersion > New Version(CurrentVersion) Then
+                    LblResult.Text = "Version " & LatestVersion.ToString() & " of " & Product & " is available. You have version " & CurrentVersion & "."
+                Else
+                    LblResult.Text = "You have the latest version of " & Product & " (" & CurrentVersion & ")."
+                End If
+            Catch ex As Exception
+                LblResult.Text = "Updates could not be checked: " & ex.Message
+                System.Diagnostics.Trace.WriteLine("Could not check for updates: " & ex.ToString())
+                Exit Sub
+            End Try
+            RaiseEvent UpdatesChecked()
+        End Sub
+    End Class
+End Namespace

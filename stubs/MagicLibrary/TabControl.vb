@@ -1,0 +1,168 @@
+' Stand-in for the Crownwood Magic tab controls (Crownwood.Magic.Controls.TabControl and TabPage),
+' built over the Windows Forms TabControl and TabPage. It has only the members Trust Manager uses;
+' the Magic look options are kept as plain properties and, apart from PositionTop, change nothing.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace Crownwood.Magic.Controls
+
+    Public Class TabControl
+        Inherits System.Windows.Forms.TabControl
+
+        ''' <summary>When the tab strip is shown. The program uses only ShowAlways.</summary>
+        Public Enum HideTabsModes
+            ShowAlways
+        End Enum
+
+        ''' <summary>The Magic drawing style. The program uses only MultiDocument.</summary>
+        Public Enum VisualAppearance
+            MultiDocument
+        End Enum
+
+        Private ReadOnly _tabPages As TabPageCollection
+        ' The designers set SelectedIndex and SelectedTab before TabPages.AddRange: the request is
+        ' kept here and carried out when that page is added.
+        Private _pendingTab As TabPage
+        Private _pendingIndex As Integer = -1
+
+        Public Sub New()
+            _tabPages = New TabPageCollection(Me)
+        End Sub
+
+        ''' <summary>The pages, typed as the stand-in's TabPage.</summary>
+        Public Shadows ReadOnly Property TabPages As TabPageCollection
+            Get
+                Return _tabPages
+            End Get
+        End Property
+
+        Public Shadows Property SelectedTab As TabPage
+            Get
+                Return TryCast(MyBase.SelectedTab, TabPage)
+            End Get
+            Set(ByVal value As TabPage)
+                _pendingIndex = -1
+                If value IsNot Nothing AndAlso Not MyBase.TabPages.Contains(value) Then
+                    _pendingTab = value
+                Else
+                    _pendingTab = Nothing
+                    MyBase.SelectedTab = value
+                End If
+            End Set
+        End Property
+
+        Public Shadows Property SelectedIndex As Integer
+            Get
+                Return MyBase.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                _pendingTab = Nothing
+                If value >= MyBase.TabPages.Count Then
+                    _pendingIndex = value
+                Else
+                    _pendingIndex = -1
+                    MyBase.SelectedIndex = value
+                End If
+            End Set
+        End Property
+
+        Public Property HideTabsMode As HideTabsModes = HideTabsModes.ShowAlways
+
+        ''' <summary>Shadows the Windows Forms TabAppearance property; it changes nothing.</summary>
+        Public Shadows Property Appearance As VisualAppearance = VisualAppearance.MultiDocument
+
+        Public Property IDEPixelBorder As Boolean = True
+        Public Property ShowArrows As Boolean = True
+        Public Property ShowClose As Boolean = True
+        Public Property BoldSelectedPage As Boolean
+
+        ''' <summary>True puts the tabs at the top, False at the bottom.</summary>
+        Public Property PositionTop As Boolean
+            Get
+                Return Alignment <> TabAlignment.Bottom
+            End Get
+            Set(ByVal value As Boolean)
+                Alignment = If(value, TabAlignment.Top, TabAlignment.Bottom)
+            End Set
+        End Property
+
+        ' The Windows Forms TabControl ignores BackColor; the Magic one showed it, and its pages take
+        ' it from here unless they set their own.
+        Private _backColor As Color = Color.Empty
+        Public Overrides Property BackColor As Color
+            Get
+                Return If(_backColor.IsEmpty, MyBase.BackColor, _backColor)
+            End Get
+            Set(ByVal value As Color)
+                If value = _backColor Then Return
+                _backColor = value
+                OnBackColorChanged(EventArgs.Empty)
+            End Set
+        End Property
+
+        Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            If _pendingTab IsNot Nothing AndAlso e.Control Is _pendingTab Then
+                _pendingTab = Nothing
+                MyBase.SelectedTab = DirectCast(e.Control, TabPage)
+            ElseIf _pendingIndex >= 0 AndAlso _pendingIndex < MyBase.TabPages.Count Then
+                MyBase.SelectedIndex = _pendingIndex
+                _pendingIndex = -1
+            ElseIf TypeOf e.Control Is TabPage AndAlso DirectCast(e.Control, TabPage).SelectWhenAdded Then
+                DirectCast(e.Control, TabPage).SelectWhenAdded = False
+                MyBase.SelectedTab = DirectCast(e.Control, TabPage)
+            End If
+        End Sub
+
+        ''' <summary>The Windows Forms page collection with its items typed as the stand-in's TabPage.</summary>
+        Public Shadows Class TabPageCollection
+            Inherits System.Windows.Forms.TabControl.TabPageCollection
+
+            Public Sub New(ByVal owner As TabControl)
+                MyBase.New(owner)
+            End Sub
+
+            Default Public Shadows ReadOnly Property Item(ByVal index As Integer) As TabPage
+                Get
+                    Return DirectCast(MyBase.Item(index), TabPage)
+                End Get
+            End Property
+        End Class
+    End Class
+
+    Public Class TabPage
+        Inherits System.Windows.Forms.TabPage
+
+        ' Selected = True set before the page is in a TabControl.
+        Friend SelectWhenAdded As Boolean
+
+        ''' <summary>The text on the tab.</summary>
+        Public Property Title As String
+            Get
+                Return Text
+            End Get
+            Set(ByVal value As String)
+                Text = value
+            End Set
+        End Property
+
+        ''' <summary>Whether this is its TabControl's selected page. Setting True selects it; False
+        ''' only cancels a selection asked for before the page was added.</summary>
+        Public Property Selected As Boolean
+            Get
+                Dim owner As System.Windows.Forms.TabControl = TryCast(Parent, System.Windows.Forms.TabControl)
+                If owner Is Nothing Then Return SelectWhenAdded
+                Return owner.SelectedTab Is Me
+            End Get
+            Set(ByVal value As Boolean)
+                Dim owner As System.Windows.Forms.TabControl = TryCast(Parent, System.Windows.Forms.TabControl)
+                If owner Is Nothing Then
+                    SelectWhenAdded = value
+                ElseIf value Then
+                    owner.SelectedTab = Me
+                End If
+            End Set
+        End Property
+    End Class
+
+End Namespace
