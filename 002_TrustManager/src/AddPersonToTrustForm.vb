@@ -30,6 +30,7 @@ Public Class AddPersonToTrustForm
             dr = dt.NewRow()
             dr("DisplayName") = "Please select..."
             dr("PersonID") = 0
+            dt.Rows.InsertAt(dr, 0)
 
             With DrpExisting
                 .DataSource = dt

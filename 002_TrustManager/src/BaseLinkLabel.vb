@@ -32,4 +32,36 @@ Public Class BaseLinkLabel
 
     End Sub
 
+    ''' <summary>
+    ''' Mono clips the end of a link label's text, and draws and hit-tests it only when it is
+    ''' aligned to the left. So the text is drawn here, and for any other alignment a click on the
+    ''' label follows its link.
+    ''' </summary>
+    Private ReadOnly Property IsLeftAligned() As Boolean
+        Get
+            Return TextAlign = ContentAlignment.TopLeft OrElse TextAlign = ContentAlignment.MiddleLeft OrElse TextAlign = ContentAlignment.BottomLeft
+        End Get
+    End Property
+
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        Dim Flags As TextFormatFlags = TextFormatFlags.WordBreak
+        Select Case TextAlign
+            Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter : Flags = Flags Or TextFormatFlags.HorizontalCenter
+            Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight : Flags = Flags Or TextFormatFlags.Right
+        End Select
+        Select Case TextAlign
+            Case ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight : Flags = Flags Or TextFormatFlags.VerticalCenter
+            Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight : Flags = Flags Or TextFormatFlags.Bottom
+        End Select
+        OnPaintBackground(e)
+        Using LinkFont As New Font(Font, FontStyle.Underline)
+            TextRenderer.DrawText(e.Graphics, Text, LinkFont, ClientRectangle, If(Enabled, LinkColor, DisabledLinkColor), Flags)
+        End Using
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        If Not IsLeftAligned AndAlso Enabled AndAlso e.Button = MouseButtons.Left AndAlso Links.Count > 0 Then OnLinkClicked(New LinkLabelLinkClickedEventArgs(Links(0)))
+    End Sub
+
 End Class

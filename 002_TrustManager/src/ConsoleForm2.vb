@@ -387,7 +387,7 @@ Partial Public Class ConsoleForm2
                 Dim trust As DataTable = TrustsDB.TrustDB.GetTrust(Database, TrustID, True)
                 If trust.Rows.Count = 1 Then
                     Dim dr As DataRow = trust.Rows(0)
-                    If Not (PeopleList.Contains(SydaRa.Conversion.ToInteger(dr("ClientID2")))) Then PeopleList.Add(SydaRa.Conversion.ToInteger(dr("ClientID2")))
+                    If Not (PeopleList.Contains(SydaRa.Conversion.ToInteger(dr("ClientID1")))) Then PeopleList.Add(SydaRa.Conversion.ToInteger(dr("ClientID1")))
                     If Not (PeopleList.Contains(SydaRa.Conversion.ToInteger(dr("ClientID2")))) Then PeopleList.Add(SydaRa.Conversion.ToInteger(dr("ClientID2")))
                 End If
 
@@ -769,6 +769,7 @@ Partial Public Class ConsoleForm2
     Public Sub RefreshTrustTaskInformation(ByVal TrustID As Integer, ByVal RefreshCalendar As Boolean, ByVal RefreshTrustList As Boolean)
         Try
             If RefreshTrustList AndAlso Not (CtlTrustQuickStart Is Nothing) Then CtlTrustQuickStart.RefreshTrust(TrustID)
+            If RefreshCalendar AndAlso Not (CtlCalendar Is Nothing) Then CtlCalendar.RefreshCurrentView()
         Catch ex As Exception
             Trace.WriteLine("The Trust Quick Start Control could not be refreshed: " & ex.ToString())
         End Try

@@ -25,8 +25,8 @@ Public Class DataGridTimePickerColumn
     End Sub
 
     Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
-        If EditingRow = rowNum AndAlso Picker.Visible Then
-            Dim Value As Object = GetColumnValueAtRow(dataSource, rowNum)
+        If EditingRow = rowNum AndAlso Picker.Visible AndAlso rowNum < dataSource.Count Then
+            Dim Value As Object = ValueAt(dataSource, rowNum)
             If IsDBNull(Value) OrElse CDate(Value).Date <> Picker.Value.Date Then SetColumnValueAtRow(dataSource, rowNum, Picker.Value.Date)
         End If
         HidePicker()
@@ -35,13 +35,19 @@ Public Class DataGridTimePickerColumn
 
     Protected Overloads Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
         If [readOnly] OrElse Me.ReadOnly OrElse Not cellIsVisible Then Exit Sub
-        Dim Value As Object = GetColumnValueAtRow(source, rowNum)
+        Dim Value As Object = ValueAt(source, rowNum)
         Picker.Value = If(IsDBNull(Value), Date.Today, CDate(Value))
         Picker.Bounds = bounds
         EditingRow = rowNum
         Picker.Visible = True
         Picker.BringToFront()
     End Sub
+
+    ''' <summary>The grid's new row at the end is not in the list until editing begins.</summary>
+    Private Function ValueAt(ByVal Source As CurrencyManager, ByVal RowNum As Integer) As Object
+        If RowNum >= Source.Count Then Return DBNull.Value
+        Return GetColumnValueAtRow(Source, RowNum)
+    End Function
 
     Private Sub HidePicker()
         Picker.Visible = False
@@ -73,7 +79,7 @@ Public Class DataGridTimePickerColumn
     End Sub
 
     Protected Overloads Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
-        Dim Value As Object = GetColumnValueAtRow(source, rowNum)
+        Dim Value As Object = ValueAt(source, rowNum)
         g.FillRectangle(backBrush, bounds)
         If Not IsDBNull(Value) Then g.DrawString(CDate(Value).ToString("d MMM yyyy"), DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.op_Implicit(bounds))
     End Sub

@@ -97,10 +97,10 @@ Public Class ManageDocumentHeadersControl
             For Each Filename In OpenFileDialog.FileNames
                 FileInfo = New System.IO.FileInfo(Filename)
                 If FileInfo.Exists Then
-                    ' The whole target path is lower-cased, so the extension test below ignores
-                    ' case. Copying overwrites any existing image with the same name.
-                    Dim TargetFile As String = Path.Combine(Folder, FileInfo.Name).ToLower
-                    If TargetFile.EndsWith(".gif") Or TargetFile.EndsWith(".jpg") Or TargetFile.EndsWith(".jpeg") Or TargetFile.EndsWith(".png") Or TargetFile.EndsWith(".bmp") Then
+                    ' The extension test below ignores case. Copying overwrites any existing
+                    ' image with the same name.
+                    Dim TargetFile As String = Path.Combine(Folder, FileInfo.Name)
+                    If TargetFile.ToLower.EndsWith(".gif") Or TargetFile.ToLower.EndsWith(".jpg") Or TargetFile.ToLower.EndsWith(".jpeg") Or TargetFile.ToLower.EndsWith(".png") Or TargetFile.ToLower.EndsWith(".bmp") Then
                         IO.File.Copy(FileInfo.FullName, TargetFile, True)
                         Count += 1
                     Else

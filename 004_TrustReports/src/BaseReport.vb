@@ -167,11 +167,11 @@ Partial Public MustInherit Class BaseReport
     End Sub
 
     Public Function AppliesToAlertType(ByVal Alert As String) As Boolean
-        ' Only the argument is lowercased, so AlertTypes must hold lowercase entries, each wrapped
-        ' in semicolons. For example, ";review;renewal;" matches "Review". When nothing matches,
-        ' execution falls through and returns False.
+        ' AlertTypes holds entries wrapped in semicolons, compared ignoring case. For example,
+        ' ";Interview;ToAction;" matches "toaction". When nothing matches, execution falls through
+        ' and returns False.
         If Alert = "" Then Return False
-        If SydaRa.Conversion.ToText(AlertTypes).IndexOf(";" & Alert.ToLower & ";") <> -1 Then Return True
+        If SydaRa.Conversion.ToText(AlertTypes).IndexOf(";" & Alert & ";", StringComparison.OrdinalIgnoreCase) <> -1 Then Return True
     End Function
 
 

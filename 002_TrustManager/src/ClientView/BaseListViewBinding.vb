@@ -38,9 +38,10 @@ Namespace ClientView
             Try
 
                 Cursor.Current = Cursors.WaitCursor
-                ' The list stays hidden while items are added. Finally shows it again after an
-                ' error and when GetData returns Nothing.
-                LV.Visible = False
+                ' The list does not repaint while items are added. Finally lets it again after an
+                ' error and when GetData returns Nothing. (Hiding it instead loses the column
+                ' headers under Mono once the columns have been rebuilt.)
+                LV.BeginUpdate()
                 Dim DT As DataTable = Me.GetData(DB, DataSearchArgs)
                 If DT Is Nothing Then
                     Exit Sub
@@ -57,10 +58,10 @@ Namespace ClientView
                 Next
 
             Catch e As Exception
-                MessageBox.ShowMessage("The system could not load your Trusts", MessageBox.Buttons.Yes, e)
+                MessageBox.ShowMessage("The system could not load your clients", MessageBox.Buttons.Yes, e)
             Finally
                 Cursor.Current = Cursors.Default
-                LV.Visible = True
+                LV.EndUpdate()
             End Try
         End Sub
 
@@ -122,7 +123,26 @@ Namespace ClientView
 
 
 
+        ''' <summary>
+        ''' Clears items as well as columns, so each bind starts from an empty list, refreshes
+        ''' included. Column i's type is stored at index i to match the header added in the same
+        ''' position.
+        ''' </summary>
         Protected Sub BindColumns(ByRef LV As BaseListView, ByVal Cols As ArrayList)
+
+            LV.Items.Clear()
+            LV.Columns.Clear()
+            Dim i As Integer
+            For i = 0 To Cols.Count - 1
+                Dim C As ListViewColumn = Cols(i)
+                LV.ColumnTypes(i) = C.ColumnType
+                Dim CH As New ColumnHeader
+                With CH
+                    .Text = C.Name
+                    .Width = C.Width
+                End With
+                LV.Columns.Add(CH)
+            Next
         End Sub
 
 

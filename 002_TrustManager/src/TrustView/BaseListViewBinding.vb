@@ -71,6 +71,7 @@ Namespace TrustView
 
 
             Dim DT As DataTable = GetData(DB, DatabindingArgs)
+            If DT Is Nothing Then DT = New DataTable ' Nothing means no rows, as in BindListView
 
 
             Dim IsInDB As Boolean = False

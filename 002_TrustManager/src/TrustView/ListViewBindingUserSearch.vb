@@ -32,7 +32,8 @@ Namespace TrustView
 
         ''' <summary>
         ''' Args holds the trust number, the name to search for and the exact-match flag, in that
-        ''' order. With fewer than three elements this throws.
+        ''' order. With fewer than three elements this throws. PersonDB has no exact-match search,
+        ''' so the flag changes nothing.
         ''' </summary>
         Protected Overrides Function GetData(ByRef DB As SydaRa.DB.MSAccess, ByVal Args() As Object) As System.Data.DataTable
 
@@ -57,20 +58,21 @@ Namespace TrustView
 
                 ' The trust is either a primary or secondary trust '
 
-                PersonID = PersonDB.SearchPersonStr(Database, SearchFor, Exactly, True)
+                PersonID = PersonDB.SearchPersonStr(Database, SearchFor, False)
 
             End If
 
-            ' A name that matches no person returns Nothing, since the function falls through
-            ' without a Return. With no name, PersonID stays an empty string rather than Nothing,
-            ' so the trust search still runs.
-            If PersonID Is Nothing AndAlso SearchFor <> "" Then
+            ' A name that matches no person gives "", and so does no name. GetData then returns
+            ' Nothing for the name only, and the trust search runs without a client filter.
+            If PersonID = "" AndAlso SearchFor <> "" Then
                 ' No matching person, so there is nothing to return '
             Else
 
-                ' Now we have all the ID's, lets search '
+                ' Now we have all the ID's, lets search. The trust number is the TrustID.
 
-                Return TrustDB.SearchTrusts(Database, Exactly, TrustNumber, PersonID)
+                Dim DT As System.Data.DataTable = TrustDB.SearchTrusts(Database, False, "", PersonID)
+                If TrustNumber <> "" Then DT.DefaultView.RowFilter = "TrustID=" & CStr(ToInteger(TrustNumber))
+                Return DT
 
             End If
 

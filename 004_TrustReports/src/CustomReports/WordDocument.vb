@@ -475,7 +475,7 @@ Namespace CustomReports
 
 #End Region
     ''' <summary>
-    ''' Read by AppliesToAlertType. Entries must be lowercase and wrapped in semicolons.
+    ''' Read by AppliesToAlertType. Entries are wrapped in semicolons.
     ''' </summary>
     Public _AlertTypes As String = ""
 

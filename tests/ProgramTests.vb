@@ -1,0 +1,157 @@
+Imports TrustsDB
+Imports TM = TrustManager.Global
+
+''' <summary>
+''' TrustManager's own jobs: what it does as it starts (the settings check and the database
+''' connection, the version comparison, the monthly backup, the template copy), the console's lists
+''' and the document wizard.
+''' </summary>
+Public Class ProgramTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+    Private ReadOnly DBPath As String = Path.Combine(Folder, "TrustManager.bbd")
+
+    ''' <summary>A standalone install's settings, all valid, on a new database.</summary>
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Folder, "backup"))
+        File.Copy(Path.Combine(InstallFolder(), "Data", "TrustManagerSchema.bbdschema"), DBPath)
+        TrustsDB.Global.LocalSettings.PathToSettingsFile = ""
+        TrustsDB.Global.Settings.PathToSettingsFile = ""
+        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.DatabasePath, DBPath)
+        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.BackupPath, Path.Combine(Folder, "backup"))
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.CompanyName, "Lee & Co Trustees")
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.CompanyAddress, "1 Queen St")
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DefaultGiftAmount, "27000")
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeGiftProcessing, "14")
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeNextMeeting, "365")
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeRemindingDocumentationFollowup, "14")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If TM.Database IsNot Nothing Then TM.Database.Dispose()
+        Directory.Delete(Folder, True)
+    End Sub
+
+    ''' <summary>The running program's major.minor, read as the start reads it.</summary>
+    Private Shared Function AppVersion() As Version
+        Dim Parts As String() = System.Windows.Forms.Application.ProductVersion.Split("."c)
+        Return New Version(CInt(Parts(0)), CInt(Parts(1)))
+    End Function
+
+    <Fact>
+    Public Sub SettingsCheckConnectsToTheDatabaseAndLoadsTheTrial()
+        Dim Db As New SydaRa.DB.MSAccess(DBPath, "", "", "")
+        Db.OpenConnection()
+        SettingsDB.UpdateSetting(Db, SettingsDB.SettingNames.ApplicationVersion, AppVersion().ToString(2))
+        Db.Dispose()
+        Dim Valid, Upgrade As Boolean
+        TM.CheckSettings(False, Valid, Upgrade)
+        Assert.True(Valid)
+        Assert.False(Upgrade)
+        TM.Database.OpenConnection()
+        Assert.Empty(TrustDB.GetTrust(TM.Database, 0).Rows)
+        TM.Database.CloseConnection()
+        Assert.True(TM.MyLicense.IsTrialVersion)
+        Assert.Equal(3, TM.MyLicense.RemainingLicensesAvailable)
+
+        ' The settings form's values are what the check reads: without a company name it fails.
+        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.CompanyName, "")
+        TM.CheckSettings(False, Valid, Upgrade)
+        Assert.False(Valid)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseOlderThanTheProgramNeedsAnUpgrade()
+        Dim DBUpgrade, AppUpgrade As Boolean
+        Dim Msg As String = ""
+        Dim App As Version = AppVersion()
+        TM.CompareDBVersionToAppVersion(New Version(App.Major, App.Minor), DBUpgrade, AppUpgrade, Msg)
+        Assert.False(DBUpgrade Or AppUpgrade)
+        TM.CompareDBVersionToAppVersion(New Version(App.Major - 1, 9), DBUpgrade, AppUpgrade, Msg)
+        Assert.True(DBUpgrade)
+        Assert.False(AppUpgrade)
+        TM.CompareDBVersionToAppVersion(New Version(App.Major, App.Minor + 1), DBUpgrade, AppUpgrade, Msg)
+        Assert.False(DBUpgrade)
+        Assert.True(AppUpgrade)
+    End Sub
+
+    <Fact>
+    Public Sub BackupZipHoldsTheDatabase()
+        TM.BackupDatabase(False)
+        Dim Zip As String = Path.Combine(Folder, "backup", "TrustManager Backup, " & Date.Now.ToString("MMMM yyyy") & ".zip")
+        Using Archive As New ICSharpCode.SharpZipLib.Zip.ZipFile(Zip)
+            Assert.Equal(1L, Archive.Count)
+            Using Saved As New MemoryStream
+                Archive.GetInputStream(Archive(0)).CopyTo(Saved)
+                Assert.Equal(File.ReadAllBytes(DBPath), Saved.ToArray())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DefaultTemplatesAreCopiedOnce()
+        Dim Defaults As DirectoryInfo = TrustReports.CustomReports.WordDocument._InstallTemplateDefaultsDirectory
+        For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "_DocTemplates"))
+            File.Copy(Template, Path.Combine(Defaults.FullName, Path.GetFileName(Template)), True)
+        Next
+        Assert.Equal("Trust Manager has automatically created one document template for use at this installation", TM.CopyDocumentTemplates(False))
+        Dim Templates As String = Path.Combine(Folder, "DocumentTemplates")
+        Assert.True(File.Exists(Path.Combine(Templates, "Gift Letter.tmt")))
+        Assert.True(File.Exists(Path.Combine(Templates, "Gift Letter - Single Client.doc")))
+        Assert.Null(TM.CopyDocumentTemplates(False))
+    End Sub
+
+    Private Function AddPerson(ByVal Db As SydaRa.DB.MSAccess, ByVal FirstName As String, ByVal LastName As String) As Integer
+        Return PersonDB.SavePerson(Db, 0, FirstName, LastName, "", "", "", Date.MinValue, "", "", "", "", "", "", "", False, False, "", "5 High St", "", "Auckland", "", False, "")
+    End Function
+
+    ''' <summary>The program's connection, on a trust with one client.</summary>
+    Private Function OpenWithTrust(ByRef TrustID As Integer) As SydaRa.DB.MSAccess
+        TM.Database = New SydaRa.DB.MSAccess(DBPath, "", "", "")
+        TM.Database.OpenConnection()
+        TrustID = TrustDB.SaveTrust(TM.Database, 0, 0, "Lee Family Trust", "", False, "", "", "", "", "", "", Date.MinValue, AddPerson(TM.Database, "Ann", "Lee"), 0, False, "", "", _
+            Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, Date.Today)
+        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
+        Return TM.Database
+    End Function
+
+    <Fact>
+    Public Sub ConsoleListsAreFilledFromTheDatabase()
+        Dim TrustID As Integer
+        Dim Db As SydaRa.DB.MSAccess = OpenWithTrust(TrustID)
+        AddPerson(Db, "Bob", "Ng")
+        Using Trusts As New TrustManager.BaseListView, Clients As New TrustManager.BaseListView
+            Dim AllTrusts As New TrustManager.TrustView.ListViewBindingAllTrusts
+            AllTrusts.BindListView(Db, Nothing, Trusts, False, 0)
+            Assert.Equal(1, Trusts.Items.Count)
+            Assert.Equal("Lee Family Trust", Trusts.Items(0).Text)
+            Assert.Equal(TrustID, CType(Trusts.Items(0).Tag, TrustDB.TrustInfo).TrustID)
+            Assert.Equal(Trusts.Columns.Count, Trusts.Items(0).SubItems.Count)
+
+            Dim NoTrust As New TrustManager.ClientView.ListViewBindingClientsWithNoTrust
+            NoTrust.BindListView(Db, Nothing, Clients, False, 0)
+            Assert.Equal(1, Clients.Items.Count)
+            Assert.Equal("Ng", Clients.Items(0).Text)
+            Assert.Equal(Clients.Columns.Count, Clients.Items(0).SubItems.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WizardPrintsAReportForATrustAndFilesIt()
+        Dim TrustID As Integer
+        Dim Db As SydaRa.DB.MSAccess = OpenWithTrust(TrustID)
+        Db.CloseConnection()
+        Using Wizard As New TrustManager.Reporting.CreateDocWizardForm(TrustID, "", 0)
+            Wizard.PrintReport(GetType(TrustReports.TrustSummary), "")
+            Assert.True(Wizard.Success)
+        End Using
+        Db.OpenConnection()
+        Dim Document As DataRow = DocumentDB.GetDocuments(Db, TrustID, 0, "", 0).Rows(0)
+        Dim Saved As String = TrustManager.ReportsDB.CreateDocumentPath(TrustID, CStr(Document("FileName")))
+        Assert.StartsWith("Lee Family Trust, Trust Summary ", CStr(Document("FileName")))
+        Assert.Contains("SUMMARY - LEE FAMILY TRUST", File.ReadAllText(Saved))
+        Assert.Contains("House", File.ReadAllText(Saved))
+    End Sub
+
+End Class
