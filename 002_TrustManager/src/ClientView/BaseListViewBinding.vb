@@ -18,6 +18,26 @@ Namespace ClientView
 
         Protected MustOverride Function GetData(ByRef DB As MSAccess, ByVal Args() As Object) As DataTable
         Protected MustOverride Function CreateColumns() As ArrayList
+
+        ''' <summary>
+        ''' The client lists' columns. Their order fixes the order of the sub-items that BindItem adds.
+        ''' </summary>
+        Protected Shared Function ClientColumns() As System.Collections.ArrayList
+
+            Dim alRet As New System.Collections.ArrayList
+
+            alRet.Add(New ListViewColumn("Last Name", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 100))
+            alRet.Add(New ListViewColumn("First Name", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 90))
+            alRet.Add(New ListViewColumn("Email", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 130))
+            alRet.Add(New ListViewColumn("Day Phone", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
+            alRet.Add(New ListViewColumn("Night Phone", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
+            alRet.Add(New ListViewColumn("Mobile", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
+            alRet.Add(New ListViewColumn("Fax", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
+            alRet.Add(New ListViewColumn("File Ref", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 70))
+
+            Return alRet
+
+        End Function
         Protected MustOverride Sub BindItem(ByRef DB As MSAccess, ByVal DR As DataRowView, ByRef LI As ListViewItem)
 
         Sub BindListView(ByRef DB As MSAccess, ByVal DataSearchArgs() As Object, ByVal LV As TrustManager.BaseListView, ByVal IsRefresh As Boolean, ByVal DefaultColumnSortIndex As Integer)

@@ -26,24 +26,8 @@ Namespace ClientView
             End With
         End Sub
 
-        ''' <summary>
-        ''' The column order here fixes the order of the sub-items that BindItem adds.
-        ''' </summary>
         Protected Overrides Function CreateColumns() As System.Collections.ArrayList
-
-            Dim alRet As New System.Collections.ArrayList
-
-            alRet.Add(New ListViewColumn("Last Name", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 100))
-            alRet.Add(New ListViewColumn("First Name", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 90))
-            alRet.Add(New ListViewColumn("Email", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 130))
-            alRet.Add(New ListViewColumn("Day Phone", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
-            alRet.Add(New ListViewColumn("Night Phone", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
-            alRet.Add(New ListViewColumn("Mobile", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
-            alRet.Add(New ListViewColumn("Fax", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 80))
-            alRet.Add(New ListViewColumn("File Ref", SydaRa.Forms.Controls.ListView.ColumnType.dbtString, 70))
-
-            CreateColumns = alRet
-
+            Return ClientColumns()
         End Function
 
         Protected Overrides Function GetData(ByRef DB As SydaRa.DB.MSAccess, ByVal Args() As Object) As System.Data.DataTable
