@@ -16,9 +16,9 @@ Partial Public MustInherit Class BaseReport
 
     ''' <summary>
     ''' Appends a table: a bold header row when Headers is given, then one row per DataRow with the
-    ''' listed fields, each column aligned as given. Dates use DateFormat; numbers, and text that
-    ''' holds a number (money comes from Str() as text), use NumberFormat. A table with no rows at
-    ''' all is left out.
+    ''' listed fields, each column aligned as given. Dates use DateFormat; numbers, and numbers as
+    ''' Str() writes them (money comes as text such as " 5" or "-5"), use NumberFormat. A table
+    ''' with no rows at all is left out.
     ''' </summary>
     Protected Sub AddTable(ByVal Table As DataTable, ByVal Headers As String(), ByVal Fields As String(), ByVal Alignments As WdParagraphAlignment(), ByVal NumberFormat As String, ByVal DateFormat As String)
         Dim FirstRow As Integer = If(Headers Is Nothing, 1, 2)
@@ -43,7 +43,7 @@ Partial Public MustInherit Class BaseReport
         Dim Number As Double
         If TypeOf Value Is Date Then
             Return CDate(Value).ToString(DateFormat)
-        ElseIf TypeOf Value Is String Then
+        ElseIf TypeOf Value Is String AndAlso (CStr(Value).StartsWith(" ") OrElse CStr(Value).StartsWith("-")) Then
             If Double.TryParse(CStr(Value), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Number) Then Return Number.ToString(NumberFormat)
         ElseIf TypeOf Value Is Double OrElse TypeOf Value Is Decimal OrElse TypeOf Value Is Single Then
             Return CDbl(Value).ToString(NumberFormat)

@@ -20,10 +20,9 @@ Namespace Crownwood.Magic.Controls
         End Enum
 
         Private ReadOnly _tabPages As TabPageCollection
-        ' The designers set SelectedIndex and SelectedTab before TabPages.AddRange: the request is
-        ' kept here and carried out when that page is added.
+        ' The designers set SelectedIndex and SelectedTab before TabPages.AddRange: the selected
+        ' page is kept here and selected when it is added.
         Private _pendingTab As TabPage
-        Private _pendingIndex As Integer = -1
 
         Public Sub New()
             _tabPages = New TabPageCollection(Me)
@@ -41,7 +40,6 @@ Namespace Crownwood.Magic.Controls
                 Return TryCast(MyBase.SelectedTab, TabPage)
             End Get
             Set(ByVal value As TabPage)
-                _pendingIndex = -1
                 If value IsNot Nothing AndAlso Not MyBase.TabPages.Contains(value) Then
                     _pendingTab = value
                 Else
@@ -56,13 +54,7 @@ Namespace Crownwood.Magic.Controls
                 Return MyBase.SelectedIndex
             End Get
             Set(ByVal value As Integer)
-                _pendingTab = Nothing
-                If value >= MyBase.TabPages.Count Then
-                    _pendingIndex = value
-                Else
-                    _pendingIndex = -1
-                    MyBase.SelectedIndex = value
-                End If
+                If value < MyBase.TabPages.Count Then MyBase.SelectedIndex = value
             End Set
         End Property
 
@@ -105,12 +97,6 @@ Namespace Crownwood.Magic.Controls
             If _pendingTab IsNot Nothing AndAlso e.Control Is _pendingTab Then
                 _pendingTab = Nothing
                 MyBase.SelectedTab = DirectCast(e.Control, TabPage)
-            ElseIf _pendingIndex >= 0 AndAlso _pendingIndex < MyBase.TabPages.Count Then
-                MyBase.SelectedIndex = _pendingIndex
-                _pendingIndex = -1
-            ElseIf TypeOf e.Control Is TabPage AndAlso DirectCast(e.Control, TabPage).SelectWhenAdded Then
-                DirectCast(e.Control, TabPage).SelectWhenAdded = False
-                MyBase.SelectedTab = DirectCast(e.Control, TabPage)
             End If
         End Sub
 
@@ -133,9 +119,6 @@ Namespace Crownwood.Magic.Controls
     Public Class TabPage
         Inherits System.Windows.Forms.TabPage
 
-        ' Selected = True set before the page is in a TabControl.
-        Friend SelectWhenAdded As Boolean
-
         ''' <summary>The text on the tab.</summary>
         Public Property Title As String
             Get
@@ -146,21 +129,16 @@ Namespace Crownwood.Magic.Controls
             End Set
         End Property
 
-        ''' <summary>Whether this is its TabControl's selected page. Setting True selects it; False
-        ''' only cancels a selection asked for before the page was added.</summary>
+        ''' <summary>Whether this is its TabControl's selected page. Setting True selects it (a
+        ''' TabControl always has one page selected, so False changes nothing).</summary>
         Public Property Selected As Boolean
             Get
                 Dim owner As System.Windows.Forms.TabControl = TryCast(Parent, System.Windows.Forms.TabControl)
-                If owner Is Nothing Then Return SelectWhenAdded
-                Return owner.SelectedTab Is Me
+                Return owner IsNot Nothing AndAlso owner.SelectedTab Is Me
             End Get
             Set(ByVal value As Boolean)
                 Dim owner As System.Windows.Forms.TabControl = TryCast(Parent, System.Windows.Forms.TabControl)
-                If owner Is Nothing Then
-                    SelectWhenAdded = value
-                ElseIf value Then
-                    owner.SelectedTab = Me
-                End If
+                If value AndAlso owner IsNot Nothing Then owner.SelectedTab = Me
             End Set
         End Property
     End Class

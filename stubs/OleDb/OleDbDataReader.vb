@@ -26,6 +26,8 @@ Namespace OleDb
             {"DBTYPE_NUMERIC", GetType(Decimal)}, {"DBTYPE_DATE", GetType(Date)}, {"DBTYPE_BOOL", GetType(Boolean)},
             {"DBTYPE_WVARCHAR", GetType(String)}, {"DBTYPE_WLONGVARCHAR", GetType(String)}, {"DBTYPE_LONGVARBINARY", GetType(Byte())}}
 
+        Private ReadOnly ColumnTypes As New Dictionary(Of Integer, Type)
+
         Friend Sub New(ByVal command As SqliteCommand, ByVal reader As SqliteDataReader)
             Me.Command = command
             Me.Reader = reader
@@ -48,8 +50,14 @@ Namespace OleDb
             Return "DBTYPE_WVARCHAR"
         End Function
 
+        ''' <summary>Worked out once a column, as every value read asks for it.</summary>
         Public Overrides Function GetFieldType(ByVal ordinal As Integer) As Type
-            Return FieldTypes(GetDataTypeName(ordinal))
+            Dim T As Type = Nothing
+            If Not ColumnTypes.TryGetValue(ordinal, T) Then
+                T = FieldTypes(GetDataTypeName(ordinal))
+                ColumnTypes(ordinal) = T
+            End If
+            Return T
         End Function
 
         Public Overrides Function GetValue(ByVal ordinal As Integer) As Object
@@ -129,6 +137,7 @@ Namespace OleDb
         End Function
 
         Public Overrides Function NextResult() As Boolean
+            ColumnTypes.Clear()
             Return Reader.NextResult()
         End Function
 

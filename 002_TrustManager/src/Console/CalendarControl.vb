@@ -10,6 +10,8 @@ Imports System.Globalization
 Public Class CalendarControl
 
     Public Event RunDocumentWizard(ByVal TrustID As Integer, ByVal AlertType As String, ByVal CalendarItemID As Integer)
+    Public Event ProcessCalendarItem(ByVal TrustID As Integer, ByVal CalendarID As Integer)
+    Public Event DeleteNotification(ByVal TrustID As Integer, ByVal CalendarID As Integer)
 
     ''' <summary>
     ''' The Text of a day with no tasks. A day with tasks has their lines as its Text, which also
@@ -551,9 +553,8 @@ Public Class CalendarControl
     End Sub
 
     ''' <summary>
-    ''' As in the pending tasks window: a task without documentation offers the wizard first. Yes
-    ''' runs the wizard and leaves the task to do; No processes it without documentation; Cancel
-    ''' does nothing.
+    ''' The console processes the task, offering the document wizard first when it has no
+    ''' documentation, as it does from the trust list.
     ''' </summary>
     Private Sub MIProcess_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIProcess.Click
         Dim CalendarID As Integer = MenuTaskID()
@@ -561,26 +562,8 @@ Public Class CalendarControl
         Dim DR As DataRow = LoadTask(CalendarID)
         If DR Is Nothing Then Exit Sub
         Dim TrustID As Integer = SydaRa.Conversion.ToInteger(DR("TrustID"))
-        Try
-            If Not SydaRa.Conversion.ToBoolean(DR("HasGeneratedDocumentation")) Then
-                Select Case MessageBox.ShowMessage("This notification has not had documentation generated for it. Would you like to generate the documentation now?", MessageBox.Buttons.YesNoCancel, Nothing)
-                    Case MessageBox.MsgResult.Yes
-                        RaiseEvent RunDocumentWizard(TrustID, SydaRa.Conversion.ToText(DR("AlertItemRef")), CalendarID)
-                        Exit Sub
-                    Case MessageBox.MsgResult.Cancel
-                        Exit Sub
-                End Select
-            End If
-            Try
-                Database.OpenConnection()
-                CalendarDB.ProcessItem(Database, CalendarID)
-            Finally
-                Database.CloseConnection()
-            End Try
-            TasksChanged(TrustID, SydaRa.Conversion.ToDate(DR("WhenOccurs")))
-        Catch ex As Exception
-            MessageBox.ShowMessage("The item failed to process", MessageBox.Buttons.Yes, ex)
-        End Try
+        RaiseEvent ProcessCalendarItem(TrustID, CalendarID)
+        TasksChanged(TrustID, SydaRa.Conversion.ToDate(DR("WhenOccurs")))
     End Sub
 
     Private Sub MIMove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIMove.Click
@@ -600,16 +583,9 @@ Public Class CalendarControl
         Dim DR As DataRow = LoadTask(CalendarID)
         If DR Is Nothing Then Exit Sub
         If MessageBox.ShowMessage("Are you sure you want to delete this task?", MessageBox.Buttons.YesNo, Nothing) <> MessageBox.MsgResult.Yes Then Exit Sub
-        Try
-            Database.OpenConnection()
-            CalendarDB.DeleteItem(Database, CalendarID)
-        Catch ex As Exception
-            MessageBox.ShowMessage("Could not remove item", MessageBox.Buttons.Yes, ex)
-            Exit Sub
-        Finally
-            Database.CloseConnection()
-        End Try
-        TasksChanged(SydaRa.Conversion.ToInteger(DR("TrustID")), SydaRa.Conversion.ToDate(DR("WhenOccurs")))
+        Dim TrustID As Integer = SydaRa.Conversion.ToInteger(DR("TrustID"))
+        RaiseEvent DeleteNotification(TrustID, CalendarID)
+        TasksChanged(TrustID, SydaRa.Conversion.ToDate(DR("WhenOccurs")))
     End Sub
 
 #End Region

@@ -184,10 +184,6 @@ Public Class TrustQuickStartControl
         Finally
             Database.CloseConnection()
         End Try
-        ' Mono leaves the new column headers unpainted when they were replaced while the list was
-        ' hidden, as BindListView does; switching the view back and forth lays them out again.
-        LstTrusts.View = View.List
-        LstTrusts.View = View.Details
         If LstTrusts.Items.Count > 0 Then
             LstTrusts.Items(0).Selected = True
             LstTrusts.Items(0).Focused = True

@@ -83,10 +83,5 @@ Namespace Reporting
                 Database.CloseConnection()
             End Try
         End Sub
-
-        Public Overrides Function ValidateStep() As String
-            If GiftID = 0 Then Return "Please choose or create a gifting for these documents"
-            Return ""
-        End Function
     End Class
 End Namespace

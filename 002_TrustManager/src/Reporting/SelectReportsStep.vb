@@ -80,10 +80,5 @@ Namespace Reporting
             LblDescription.Text = R.LongName & ": " & R.Description
             If R.RequiresGiftID Then LblDescription.Text &= " (needs a gifting)"
         End Sub
-
-        Public Overrides Function ValidateStep() As String
-            If SelectedCount() = 0 Then Return "Please tick at least one document to create"
-            Return ""
-        End Function
     End Class
 End Namespace

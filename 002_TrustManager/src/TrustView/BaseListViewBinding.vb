@@ -36,9 +36,9 @@ Namespace TrustView
             Try
 
                 Cursor.Current = Cursors.WaitCursor
-                ' Hidden during the load. Finally shows it again after an error or a Nothing
-                ' result.
-                LV.Visible = False
+                ' Not repainted during the load. Finally lets it again after an error or a Nothing
+                ' result. (Hiding it instead loses the column headers under Mono.)
+                LV.BeginUpdate()
                 Dim DT As DataTable = Me.GetData(DB, DataSearchArgs)
                 If DT Is Nothing Then
                     Exit Sub
@@ -58,7 +58,7 @@ Namespace TrustView
                 MessageBox.ShowMessage("The system could not load your Trusts", MessageBox.Buttons.Yes, e)
             Finally
                 Cursor.Current = Cursors.Default
-                LV.Visible = True
+                LV.EndUpdate()
             End Try
         End Sub
 

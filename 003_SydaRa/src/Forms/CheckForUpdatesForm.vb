@@ -1,8 +1,8 @@
 Namespace Forms
     ''' <summary>
     ''' Checks for a newer version when loaded and shows the result. There is no update service: the
-    ''' latest version is the first line of the file named by the environment variable
-    ''' TRUSTMANAGER_UPDATES_FILE, or else of latest-version.txt in the program's folder.
+    ''' latest version is the first line not starting with # of latest-version.txt in the program's
+    ''' folder.
     ''' UpdatesChecked is raised when the check succeeds, whatever its result.
     ''' </summary>
     Public Class CheckForUpdatesForm
@@ -42,11 +42,11 @@ Namespace Forms
             MyBase.OnLoad(e)
             Dim LatestVersion As Version
             Try
-                Dim FileName As String = Environment.GetEnvironmentVariable("TRUSTMANAGER_UPDATES_FILE")
-                If FileName = "" Then FileName = System.IO.Path.Combine(Application.StartupPath, "latest-version.txt")
-                Dim Line As String = System.IO.File.ReadAllText(FileName).Trim()
-                If Line.Contains(vbLf) Then Line = Line.Substring(0, Line.IndexOf(vbLf)).Trim()
-                LatestVersion = New Version(Line)
+                Dim Line As String = ""
+                For Each Line In System.IO.File.ReadAllLines(System.IO.Path.Combine(Application.StartupPath, "latest-version.txt"))
+                    If Not Line.StartsWith("#") Then Exit For
+                Next
+                LatestVersion = New Version(Line.Trim())
                 If LatestVersion > New Version(CurrentVersion) Then
                     LblResult.Text = "Version " & LatestVersion.ToString() & " of " & Product & " is available. You have version " & CurrentVersion & "."
                 Else

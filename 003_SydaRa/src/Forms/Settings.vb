@@ -2,8 +2,8 @@ Imports System.Xml
 
 Namespace Forms
     ''' <summary>
-    ''' Named settings kept in an XML file at PathToSettingsFile. Keys are enum members, stored by
-    ''' name. A missing file, key or path gives the default.
+    ''' Named settings kept in an XML file at PathToSettingsFile, which is made when first read if it
+    ''' is not there. Keys are enum members, stored by name. A missing key or path gives the default.
     ''' </summary>
     Public Class Settings
         Private _PathToSettingsFile As String = ""
@@ -27,6 +27,26 @@ Namespace Forms
 
         Public Sub SetSetting(ByVal Key As [Enum], ByVal Value As String)
             Load()(Key.ToString()) = Conversion.ToText(Value)
+            Save()
+        End Sub
+
+        Private Function Load() As Dictionary(Of String, String)
+            If Values IsNot Nothing Then Return Values
+            Values = New Dictionary(Of String, String)
+            If _PathToSettingsFile = "" Then Return Values
+            If Not System.IO.File.Exists(_PathToSettingsFile) Then
+                Save()
+                Return Values
+            End If
+            Dim Doc As New XmlDocument
+            Doc.Load(_PathToSettingsFile)
+            For Each Setting As XmlElement In Doc.DocumentElement.SelectNodes("setting")
+                Values(Setting.GetAttribute("name")) = Setting.InnerText
+            Next
+            Return Values
+        End Function
+
+        Private Sub Save()
             If _PathToSettingsFile = "" Then Exit Sub
             Dim Doc As New XmlDocument
             Dim Root As XmlElement = Doc.AppendChild(Doc.CreateElement("settings"))
@@ -37,18 +57,5 @@ Namespace Forms
             Next
             Doc.Save(_PathToSettingsFile)
         End Sub
-
-        Private Function Load() As Dictionary(Of String, String)
-            If Values IsNot Nothing Then Return Values
-            Values = New Dictionary(Of String, String)
-            If _PathToSettingsFile <> "" AndAlso System.IO.File.Exists(_PathToSettingsFile) Then
-                Dim Doc As New XmlDocument
-                Doc.Load(_PathToSettingsFile)
-                For Each Setting As XmlElement In Doc.DocumentElement.SelectNodes("setting")
-                    Values(Setting.GetAttribute("name")) = Setting.InnerText
-                Next
-            End If
-            Return Values
-        End Function
     End Class
 End Namespace
