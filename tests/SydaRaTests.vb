@@ -108,4 +108,24 @@ Public Class SydaRaTests
         Assert.Equal("http://www.example.com/contact.html", Text.Parse.GetFullUrl("www.example.com/docs/index.html", "../contact.html"))
     End Sub
 
+    Private Enum Keys
+        CompanyName
+        DatabasePath
+    End Enum
+
+    <Fact>
+    Public Sub SettingsKeepTheirValuesInTheirFile()
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Dim Saved As New SydaRa.Forms.Settings With {.PathToSettingsFile = FileName}
+        Assert.Equal("none", Saved.GetSetting(Keys.CompanyName, "none"))
+        Assert.True(File.Exists(FileName))
+        Saved.SetSetting(Keys.CompanyName, "Lee & Co")
+        Dim Read As New SydaRa.Forms.Settings With {.PathToSettingsFile = FileName}
+        Assert.Equal("Lee & Co", Read.GetSetting(Keys.CompanyName))
+        Assert.Equal("", Read.GetSetting(Keys.DatabasePath))
+        Read.PathToSettingsFile = ""
+        Assert.Equal("", Read.GetSetting(Keys.CompanyName))
+        File.Delete(FileName)
+    End Sub
+
 End Class

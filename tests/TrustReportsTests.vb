@@ -23,6 +23,7 @@ Public Class TrustReportsTests
             Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, New Date(2023, 6, 1))
         TrustDB.AddPerson(Db, TrustID, AddPerson("Tom", "Trustee", ""), PersonDB.PersonTypes.Trustee)
         Db.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, ItemValueForPerson2, WhenCreated) values (" & TrustID & ", 'House', 150000, 150000, #5 Jan 2024#)")
+        Db.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, ItemValueForPerson2, WhenCreated) values (" & TrustID & ", '2019', 0, 0, #6 Jan 2024#)")
         TrustDB.AddGift(Db, TrustID, "First gift", New Date(2024, 2, 1), 27000, 27000)
         GiftID = TrustDB.AddGift(Db, TrustID, "Second gift", New Date(2025, 2, 1), 20000, 10000)
         CalendarDB.AddItem(Db, TrustID, AlertDB.AlertTypes.ToAction.ToString, 0, "First Meeting", New Date(2023, 6, 2), False)
@@ -57,6 +58,7 @@ Public Class TrustReportsTests
         Assert.Contains("Tom Trustee", Text)
         Assert.Contains("Item" & vbTab & "Created" & vbTab & "Ann Lee" & vbTab & "Bob Lee", Text)
         Assert.Contains("House" & vbTab & "5 Jan 2024" & vbTab & "150,000.00" & vbTab & "150,000.00", Text)
+        Assert.Contains(vbLf & "2019" & vbTab & "6 Jan 2024" & vbTab, Text)
         Assert.Contains("Second gift" & vbTab & "1 Feb 2025" & vbTab & "20,000.00" & vbTab & "10,000.00", Text)
         Assert.Contains("To action" & vbTab & "First Meeting" & vbTab & "2 Jun 2023", Text)
 
@@ -110,6 +112,15 @@ Public Class TrustReportsTests
         Assert.Contains("Dear Ann", ToAnnAlone)
         Assert.Contains("the trustees forgave $20,000.00 of the amount", ToAnnAlone)
         Assert.Contains("Your giftings to date total $47,000.00, and the trust now owes you $103,000.00.", ToAnnAlone)
+    End Sub
+
+    <Fact>
+    Public Sub TemplatesApplyToTheirAlertTypesWhateverTheCase()
+        Dim Letter As New WordDocument With {._AlertTypes = ";Interview;ToAction;"}
+        Assert.True(Letter.AppliesToAlertType("ToAction"))
+        Assert.True(Letter.AppliesToAlertType("toaction"))
+        Assert.False(Letter.AppliesToAlertType("PatientCall"))
+        Assert.False(Letter.AppliesToAlertType(""))
     End Sub
 
     <Fact>
