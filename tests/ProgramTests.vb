@@ -7,31 +7,7 @@ Imports TM = TrustManager.Global
 ''' and the document wizard.
 ''' </summary>
 Public Class ProgramTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-    Private ReadOnly DBPath As String = Path.Combine(Folder, "TrustManager.bbd")
-
-    ''' <summary>A standalone install's settings, all valid, on a new database.</summary>
-    Public Sub New()
-        Directory.CreateDirectory(Path.Combine(Folder, "backup"))
-        File.Copy(Path.Combine(InstallFolder(), "Data", "TrustManagerSchema.bbdschema"), DBPath)
-        TrustsDB.Global.LocalSettings.PathToSettingsFile = ""
-        TrustsDB.Global.Settings.PathToSettingsFile = ""
-        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.DatabasePath, DBPath)
-        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.BackupPath, Path.Combine(Folder, "backup"))
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.CompanyName, "Lee & Co Trustees")
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.CompanyAddress, "1 Queen St")
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DefaultGiftAmount, "27000")
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeGiftProcessing, "14")
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeNextMeeting, "365")
-        TrustsDB.Global.Settings.SetSetting(TrustsDB.Global.SettingType.DaysBeforeRemindingDocumentationFollowup, "14")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If TM.Database IsNot Nothing Then TM.Database.Dispose()
-        Directory.Delete(Folder, True)
-    End Sub
+    Inherits ProgramFixture
 
     ''' <summary>The running program's major.minor, read as the start reads it.</summary>
     Private Shared Function AppVersion() As Version
@@ -102,16 +78,11 @@ Public Class ProgramTests
         Assert.Null(TM.CopyDocumentTemplates(False))
     End Sub
 
-    Private Function AddPerson(ByVal Db As SydaRa.DB.MSAccess, ByVal FirstName As String, ByVal LastName As String) As Integer
-        Return PersonDB.SavePerson(Db, 0, FirstName, LastName, "", "", "", Date.MinValue, "", "", "", "", "", "", "", False, False, "", "5 High St", "", "Auckland", "", False, "")
-    End Function
-
     ''' <summary>The program's connection, on a trust with one client.</summary>
     Private Function OpenWithTrust(ByRef TrustID As Integer) As SydaRa.DB.MSAccess
-        TM.Database = New SydaRa.DB.MSAccess(DBPath, "", "", "")
+        Connect()
+        TrustID = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
         TM.Database.OpenConnection()
-        TrustID = TrustDB.SaveTrust(TM.Database, 0, 0, "Lee Family Trust", "", False, "", "", "", "", "", "", Date.MinValue, AddPerson(TM.Database, "Ann", "Lee"), 0, False, "", "", _
-            Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, Date.MinValue, Date.Today)
         TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
         Return TM.Database
     End Function
@@ -120,7 +91,9 @@ Public Class ProgramTests
     Public Sub ConsoleListsAreFilledFromTheDatabase()
         Dim TrustID As Integer
         Dim Db As SydaRa.DB.MSAccess = OpenWithTrust(TrustID)
-        AddPerson(Db, "Bob", "Ng")
+        Db.CloseConnection()
+        AddPerson("Bob", "Ng")
+        Db.OpenConnection()
         Using Trusts As New TrustManager.BaseListView, Clients As New TrustManager.BaseListView
             Dim AllTrusts As New TrustManager.TrustView.ListViewBindingAllTrusts
             AllTrusts.BindListView(Db, Nothing, Trusts, False, 0)

@@ -59,9 +59,18 @@ Public Class BaseLinkLabel
         End Using
     End Sub
 
+    ' Set when Mono's own hit-test raised the click, so OnMouseUp does not raise it a second time.
+    Private _LinkClickRaised As Boolean
+
+    Protected Overrides Sub OnLinkClicked(ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        _LinkClickRaised = True
+        MyBase.OnLinkClicked(e)
+    End Sub
+
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+        _LinkClickRaised = False
         MyBase.OnMouseUp(e)
-        If Not IsLeftAligned AndAlso Enabled AndAlso e.Button = MouseButtons.Left AndAlso Links.Count > 0 Then OnLinkClicked(New LinkLabelLinkClickedEventArgs(Links(0)))
+        If Not _LinkClickRaised AndAlso Not IsLeftAligned AndAlso Enabled AndAlso e.Button = MouseButtons.Left AndAlso Links.Count > 0 Then OnLinkClicked(New LinkLabelLinkClickedEventArgs(Links(0)))
     End Sub
 
 End Class

@@ -95,7 +95,6 @@ Public Class CalendarItemControl
             If ClientRectangle.Height > 0 And ClientRectangle.Width > 0 Then
                 BGBrushOver = New LinearGradientBrush(ClientRectangle, Color.White, Color.Silver, LinearGradientMode.ForwardDiagonal)
             End If
-            BorderPen = New Pen(Color.LightGray, 3)
         Catch ex As Exception
             Trace.WriteLine(ex.ToString)
         End Try

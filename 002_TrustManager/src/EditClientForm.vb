@@ -319,7 +319,7 @@ Public Class EditClientForm : Inherits BaseForm
       TxtCity.TextChanged, TxtCountry.TextChanged, TxtIRD.TextChanged, TxtFileRef.TextChanged, ChkGST.CheckedChanged, TxtPhoneDay.TextChanged, _
       TxtNightPhone.TextChanged, TxtFax.TextChanged, TxtMobile.TextChanged, TxtEmail.TextChanged, _
       TxtOccupation.TextChanged, TxtSalutation.TextChanged, TxtMiddleInitial.TextChanged, _
-      DTPBirthDate.TextChanged
+      DTPBirthDate.TextChanged, TxtPreferredName.TextChanged, ChkActive.CheckedChanged
     ' Any edit marks the form unsaved.
     IsSaved = False
 

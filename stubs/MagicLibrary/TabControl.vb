@@ -92,6 +92,18 @@ Namespace Crownwood.Magic.Controls
             End Set
         End Property
 
+        ' Mono lays the pages out while it scales the tab control and then scales the pages'
+        ' children again, so anchored children moved twice; the pages wait until all is scaled.
+        Protected Overrides Sub ScaleCore(ByVal dx As Single, ByVal dy As Single)
+            For Each page As System.Windows.Forms.TabPage In MyBase.TabPages
+                page.SuspendLayout()
+            Next
+            MyBase.ScaleCore(dx, dy)
+            For Each page As System.Windows.Forms.TabPage In MyBase.TabPages
+                page.ResumeLayout()
+            Next
+        End Sub
+
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             If _pendingTab IsNot Nothing AndAlso e.Control Is _pendingTab Then

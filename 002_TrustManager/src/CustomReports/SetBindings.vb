@@ -425,6 +425,7 @@ Public Class SetBindings
 
             Me.LstBookmarks.SelectedItems.Clear()
             DocDetails.BookMarkBindings.Clear()
+            ControlChanged(Me, Nothing)
 
             MessageBox.ShowMessage(ResultMsg, MessageBox.Buttons.Yes, Nothing)
         Catch ex As Exception
@@ -463,6 +464,7 @@ Public Class SetBindings
             LstGeneral.ClearSelection()
             LstGeneral.SelectItem(MethodName)
         End If
+        ControlChanged(Me, Nothing)
     End Sub
 End Class
 End Namespace

@@ -1,0 +1,102 @@
+Imports System.Windows.Forms
+Imports TrustManager
+Imports TM = TrustManager.Global
+
+''' <summary>
+''' The console's jobs that open the trust and client forms: a new trust within the trial's limit,
+''' a new client with the trust made for them, a client's trusts, and the transactions summary
+''' that a trust's Debt Back tab prints through the console.
+''' </summary>
+Public Class ConsoleTests
+    Inherits ProgramFixture
+
+    ''' <summary>The console as the start leaves it, with the licence loaded.</summary>
+    Private Function OpenConsole() As ConsoleForm2
+        TM.LoadLicense()
+        Dim Main As New ConsoleForm2
+        Main.Show()
+        Return Main
+    End Function
+
+    <Fact>
+    Public Sub NewTrustOpensUntilTheTrialIsUsedUp()
+        Connect()
+        Dim Ann As Integer = AddPerson("Ann", "Lee")
+        AddTrust("One", Ann)
+        AddTrust("Two", Ann)
+        Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
+            Main.MMNewTrust.PerformClick()
+            Assert.NotNull(OpenForm(Of EditTrustForm))
+            OpenForm(Of EditTrustForm).Dispose()
+
+            AddTrust("Three", Ann)
+            TM.LoadLicense()
+            Main.MMNewTrust.PerformClick()
+            Assert.Null(OpenForm(Of EditTrustForm))
+            Assert.StartsWith("Thank you for evaluating Trust Manager", D.Messages.Single())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewClientIsCheckedSavedGivenAnAddressAndATrust()
+        Connect()
+        Dim Bob As Integer = AddPerson("Bob", "Ng")
+        Using D As New Dialogs(Dialogs.Press("BtnOK"), Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
+            Main.MMNewCustomer.PerformClick()
+            Dim Client As EditClientForm = OpenForm(Of EditClientForm)()
+            Client.BtnSave.PerformClick()
+            Assert.Contains("Please specify a first name", D.Messages(0))
+            Assert.Contains("The address of this client is required", D.Messages(0))
+
+            Client.TxtFirstName.Text = "Ann"
+            Client.TxtLastName.Text = "Lee"
+            Client.DrpOtherClients.SelectedItem = Client.DrpOtherClients.Items.Cast(Of ListViewItem).Single(Function(I) I.Text.Contains("Ng"))
+            ClickLink(Client.BtnCopyAddress)
+            Assert.Equal("5 High St", Client.TxtStreet.Text)
+            Client.BtnCreateTrust.PerformClick()
+            Assert.Equal(2, D.Messages.Count)
+        End Using
+        Dim Ann As DataRow = Query("select * from Person where LastName='Lee'")(0)
+        Assert.Equal("Auckland", CStr(Ann("City")))
+        Assert.Equal(CInt(Ann("PersonID")), OpenForm(Of EditTrustForm).ClientID1)
+    End Sub
+
+    <Fact>
+    Public Sub ClientsTrustsAreListedByRoleAndOpened()
+        Connect()
+        Dim Ann As Integer = AddPerson("Ann", "Lee")
+        Dim Own As Integer = AddTrust("Lee Family Trust", Ann)
+        Dim Other As Integer = AddTrust("Ng Family Trust", AddPerson("Bob", "Ng"))
+        TM.Database.OpenConnection()
+        TrustsDB.TrustDB.AddPerson(TM.Database, Other, Ann, TrustsDB.PersonDB.PersonTypes.Trustee)
+        TM.Database.CloseConnection()
+        Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
+            CallPrivate(Main, "EditCustomer", Ann)
+            Dim Client As EditClientForm = OpenForm(Of EditClientForm)()
+            Assert.Equal(2, Client.LstTrusts.Items.Count)
+            Client.DrpTrustFilter.SelectedItem = "Trustee"
+            Assert.Equal("Ng Family Trust", Client.LstTrusts.Items.Cast(Of ListViewItem).Single().Text)
+            DoubleClickItem(Client.LstTrusts, "Ng Family Trust")
+            Assert.Equal("Ng Family Trust", OpenForm(Of EditTrustForm).TxtTitle.Text)
+            Assert.Empty(D.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DebtBackTabPrintsTheTransactionsSummaryThroughTheConsole()
+        Connect()
+        Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
+        TM.Database.OpenConnection()
+        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
+        TM.Database.CloseConnection()
+        Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
+            CallPrivate(Main, "EditTrust", TrustID, 0)
+            Click(OpenForm(Of EditTrustForm).CtlTrustItems.BtnPrintTransactions)
+            Assert.Empty(D.Messages)
+        End Using
+        Dim FileName As String = CStr(Query("select FileName from Document")(0)(0))
+        Dim Text As String = File.ReadAllText(ReportsDB.CreateDocumentPath(TrustID, FileName))
+        Assert.Contains("House", Text)
+    End Sub
+
+End Class

@@ -1,0 +1,80 @@
+Imports System.Windows.Forms
+Imports TrustManager
+Imports TrustReports.CustomReports
+Imports TM = TrustManager.Global
+
+''' <summary>
+''' Documents from the console: a precedent made in the precedent editor with a binding, and a
+''' file imported into a trust.
+''' </summary>
+Public Class DocumentTests
+    Inherits ProgramFixture
+
+    ''' <summary>Clicks the console's Documents menu entry with the text given.</summary>
+    Private Shared Sub DocumentsMenu(ByVal Main As ConsoleForm2, ByVal Text As String)
+        Main.MIDocuments.MenuItems.Cast(Of MenuItem).First(Function(M) M.Text = Text).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub PrecedentIsCheckedSavedAndBindingABookmarkMarksItUnsaved()
+        Connect()
+        Dim Method As String = ""
+        Dim UnsavedAfterBinding As Boolean
+        Dim Edit As Action(Of Form) = Sub(F As Form)
+                                          Dim Editor As CustomReports.ViewDocumentsForm = CType(F, CustomReports.ViewDocumentsForm)
+                                          Editor.MMSave.PerformClick()
+                                          Editor.TxtName.Text = "Deed of Gift"
+                                          File.WriteAllText(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift - Single Client.doc"), "Dear [[Greeting]]" & vbCrLf)
+                                          Dim Template As CustomReports.SetBindings = Editor.ClientTemplate1
+                                          ClickLink(Template.BtnReloadBookmarks)
+                                          Editor.MMSave.PerformClick()
+                                          SelectItem(Template.LstBookmarks, "Greeting")
+                                          Dim Binding As ListViewItem = Template.LstClient1.LstBindings.Items(0)
+                                          Method = CStr(Binding.Tag)
+                                          SelectItem(Template.LstClient1.LstBindings, Binding.Text)
+                                          UnsavedAfterBinding = Editor.Text.EndsWith("*")
+                                          Editor.MMSave.PerformClick()
+                                          Editor.MMExit.PerformClick()
+                                      End Sub
+        TM.LoadLicense()
+        Using D As New Dialogs(Sub(F As Form) F.Close(), Edit), Main As New ConsoleForm2
+            Main.Show()
+            DocumentsMenu(Main, "Create a new document precedent...")
+            Assert.Equal({"[Microsoft Word Required]", "[Invalid Data]"}, D.Messages)
+            Dim Entries As IEnumerable(Of MenuItem) = Main.MIDocuments.MenuItems.Cast(Of MenuItem)
+            Assert.Contains(Entries.Concat(Entries.SelectMany(Function(M) M.MenuItems.Cast(Of MenuItem)())), Function(M) M.Text = "Deed of Gift")
+        End Using
+        Assert.True(UnsavedAfterBinding)
+        Dim Saved As WordDocument = WordDocument.Create(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift.tmt"))
+        Dim Bound As WordDocument.BookmarkBinding = Saved.Client1Document.BookMarkBindings.Cast(Of WordDocument.BookmarkBinding).Single()
+        Assert.Equal("Greeting", Bound.BookmarkName)
+        Assert.Equal(Method, Bound.BindingMethodName)
+    End Sub
+
+    <Fact>
+    Public Sub FileIsImportedIntoTheTrustChosen()
+        Connect()
+        Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
+        Dim Letter As String = Path.Combine(Folder, "Letter from IRD.txt")
+        File.WriteAllText(Letter, "Tax return received")
+        Dim Import As Action(Of Form) = Sub(F As Form)
+                                            Dim Upload As UploadDocForm = CType(F, UploadDocForm)
+                                            Upload.BtnSave.PerformClick()
+                                            Upload.TxtFile.Text = Letter
+                                            Upload.TxtNotes.Text = "2029 return"
+                                            Upload.BtnSave.PerformClick()
+                                        End Sub
+        Dim ChooseTrust As Action(Of Form) = Sub(F As Form) DoubleClickItem(CType(F, SearchTrustForm).CtlSearch.LstTrusts, "Lee Family Trust")
+        TM.LoadLicense()
+        Using D As New Dialogs(Import, ChooseTrust, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
+            Main.Show()
+            Main.MMImportDocument.PerformClick()
+            Assert.Equal("No file has been specified", D.Messages.Single())
+        End Using
+        Dim Document As DataRow = Query("select * from Document")(0)
+        Assert.Equal(TrustID, CInt(Document("TrustID")))
+        Assert.Equal("2029 return", CStr(Document("DocDesc")))
+        Assert.Equal("Tax return received", File.ReadAllText(ReportsDB.CreateDocumentPath(TrustID, "Letter from IRD.txt")))
+    End Sub
+
+End Class
