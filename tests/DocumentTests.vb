@@ -71,6 +71,17 @@ Public Class DocumentTests
             Main.MMImportDocument.PerformClick()
             Assert.Equal("No file has been specified", D.Messages.Single())
         End Using
+        Dim ImportAgain As Action(Of Form) = Sub(F As Form)
+                                                 CType(F, UploadDocForm).TxtFile.Text = Letter
+                                                 CType(F, UploadDocForm).BtnSave.PerformClick()
+                                                 CType(F, UploadDocForm).BtnCancel.PerformClick()
+                                             End Sub
+        Using D As New Dialogs(ImportAgain, ChooseTrust, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
+            Main.Show()
+            Main.MMImportDocument.PerformClick()
+            Assert.StartsWith("You have already imported a file with this name", D.Messages.Single())
+        End Using
+        Assert.Equal(1, Query("select * from Document").Count)
         Dim Document As DataRow = Query("select * from Document")(0)
         Assert.Equal(TrustID, CInt(Document("TrustID")))
         Assert.Equal("2029 return", CStr(Document("DocDesc")))

@@ -73,7 +73,7 @@ Public Class Dialogs
 
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Action(Of Form))
-    Private ReadOnly Seen As New HashSet(Of Form)
+    Private ReadOnly Answered As New Dictionary(Of Form, Date)
     Private Newest As Form
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
@@ -89,17 +89,23 @@ Public Class Dialogs
         ' A dialog is answered once it has stayed the newest for a whole tick: a form shows before
         ' its Load, which may open a dialog of its own.
         If F IsNot Newest Then Newest = F : Exit Sub
-        If F Is Nothing OrElse Not Seen.Add(F) Then Exit Sub
+        If F Is Nothing Then Exit Sub
+        If Answered.ContainsKey(F) Then
+            ' A dialog its answer left open would hold the test for ever: it is closed and noted.
+            If Date.Now - Answered(F) > TimeSpan.FromSeconds(20) Then Messages.Add("Left open: " & F.Text) : Answered(F) = Date.MaxValue : F.Close()
+            Exit Sub
+        End If
+        Answered(F) = Date.Now
         If TypeOf F Is TrustManager.MessageBox Then Messages.Add(F.Controls.Find("LblMessage", True)(0).Text)
         ' Of a plain MsgBox only the title is kept: Mono draws its text.
         If F.GetType().FullName.StartsWith("System.Windows.Forms.MessageBox") Then Messages.Add("[" & F.Text & "]")
         Dim Answer As Action(Of Form) = If(Answers.Count > 0, Answers.Dequeue(), Sub(Dialog As Form) Dialog.Close())
         ' Posted rather than called: the timer does not tick again until this handler returns,
         ' and an answer may open a dialog of its own.
-        F.BeginInvoke(New MethodInvoker(Sub() Answered(F, Answer)))
+        F.BeginInvoke(New MethodInvoker(Sub() Answer_Run(F, Answer)))
     End Sub
 
-    Private Sub Answered(ByVal F As Form, ByVal Answer As Action(Of Form))
+    Private Sub Answer_Run(ByVal F As Form, ByVal Answer As Action(Of Form))
         Try
             Answer(F)
         Catch Ex As Exception

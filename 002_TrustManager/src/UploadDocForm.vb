@@ -122,6 +122,13 @@ Public Class UploadDocForm
 
         Dim filename As String = Path.GetFileName(TxtFile.Text)
 
+        ' Checked before the record is written, so a refused name leaves no record behind.
+        Dim existing As New FileInfo(ReportsDB.CreateDocumentPath(TrustID, filename))
+        If existing.Exists Then
+            MessageBox.ShowMessage("You have already imported a file with this name '" & existing.FullName & "'. Please select another.", MessageBox.Buttons.Yes, Nothing)
+            Exit Sub
+        End If
+
         Try
             [Global].Database.OpenConnection()
             ' The record is written before the copy. The returned ID replaces DocumentID and is
@@ -147,13 +154,6 @@ Public Class UploadDocForm
             Dim fol As New DirectoryInfo(Path.GetDirectoryName(docPath))
             If Not fol.Exists Then
                 fol.Create()
-            End If
-
-            Dim existing As FileInfo
-            existing = New FileInfo(docPath)
-            If existing.Exists Then
-                MessageBox.ShowMessage("You have already imported a file with this name '" & existing.FullName & "'. Please select another.", MessageBox.Buttons.Yes, Nothing)
-                Exit Sub
             End If
 
             File.Copy(TxtFile.Text, docPath, True)

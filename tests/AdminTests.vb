@@ -1,0 +1,85 @@
+Imports System.Windows.Forms
+Imports TrustManager
+Imports TM = TrustManager.Global
+
+''' <summary>
+''' The jobs of the tray and the Admin menu: the settings, the staff, and
+''' the licence form.
+''' </summary>
+Public Class AdminTests
+    Inherits ProgramFixture
+
+    <Fact>
+    Public Sub SettingsAreCheckedAndSaved()
+        Connect()
+        ' The running program here is the test runner: the database is given its version, as the
+        ' start would otherwise ask for an upgrade.
+        TM.Database.OpenConnection()
+        Dim Running As String() = Application.ProductVersion.Split("."c)
+        TrustsDB.SettingsDB.UpdateSetting(TM.Database, TrustsDB.SettingsDB.SettingNames.ApplicationVersion, Running(0) & "." & Running(1))
+        TM.Database.CloseConnection()
+        Dim SettingsFile As String = Path.Combine(Folder, "settings.xml")
+        TrustsDB.Global.LocalSettings.SetSetting(TrustsDB.Global.LocalSettingType.SettingsFilePath, SettingsFile)
+        Dim NewBackup As String = Path.Combine(Folder, "monthly backups")
+        Dim Edit As Action(Of Form) = Sub(F As Form)
+                                          Dim Settings As SettingsForm = CType(F, SettingsForm)
+                                          Settings.TxtCompanyName.Text = ""
+                                          Settings.BtnSave.PerformClick()
+                                          Settings.TxtCompanyName.Text = "Ng & Partners"
+                                          Settings.TxtBackupPath.Text = NewBackup
+                                          Settings.BtnSave.PerformClick()
+                                      End Sub
+        Using D As New Dialogs(Edit, Dialogs.Press("BtnOK"), Dialogs.Press("BtnOK"))
+            TM.EditSettings()
+            Assert.Equal("Please specify your company name", D.Messages(0).Trim())
+            Assert.StartsWith("The specified backup path '" & NewBackup & "' does not exist. Create?", D.Messages(1))
+        End Using
+        Assert.True(Directory.Exists(NewBackup))
+        Assert.Equal(NewBackup, TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.BackupPath, ""))
+        Assert.Contains("Ng &amp; Partners", File.ReadAllText(SettingsFile))
+    End Sub
+
+    <Fact>
+    Public Sub StaffMemberIsAddedFromTheConsole()
+        Connect()
+        Dim AddStaff As Action(Of Form) = Sub(F As Form)
+                                              Dim Staff As ManageStaffForm = CType(F, ManageStaffForm)
+                                              Staff.BtnNew.PerformClick()
+                                              Staff.BtnSave.PerformClick()
+                                              Staff.TxtFirstName.Text = "Carol"
+                                              Staff.TxtLastName.Text = "Ng"
+                                              Staff.TxtPhone.Text = "09 555 0101"
+                                              Staff.BtnSave.PerformClick()
+                                              Staff.BtnClose.PerformClick()
+                                          End Sub
+        TM.LoadLicense()
+        Using D As New Dialogs(AddStaff, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
+            Main.Show()
+            Main.MMManageStaff.PerformClick()
+            Assert.Equal("Please enter a name for this staff member", D.Messages.Single())
+        End Using
+        Dim Carol As DataRow = Query("select * from Person where LastName='Ng'")(0)
+        Assert.True(CBool(Carol("IsEmployee")))
+        Assert.Equal("09 555 0101", CStr(Carol("PhoneDay")))
+    End Sub
+
+    <Fact>
+    Public Sub LicenceFormRefusesABadKeyAndActivatesTheTrial()
+        Connect()
+        Dim EnterKey As Action(Of Form) = Sub(F As Form)
+                                              F.Controls.Find("TxtKey", True)(0).Text = "ABCD-1234"
+                                              Dialogs.Press("BtnOK")(F)
+                                              Dialogs.Press("BtnTrial")(F)
+                                          End Sub
+        Dim Yes As Action(Of Form) = Sub(F As Form) F.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = "Yes").PerformClick()
+        Using D As New Dialogs(EnterKey, Sub(F As Form) F.Close(), Yes, Dialogs.Press("BtnOK"))
+            TM.EditLicense()
+            Assert.Equal("[Licence Manager]", D.Messages(0))
+            Assert.Equal("[Licence Manager]", D.Messages(1))
+            Assert.StartsWith("The trial version is activated", D.Messages(2))
+        End Using
+        Assert.True(TM.MyLicense.IsTrialVersion)
+        Assert.Equal("", New SydaRa.RegistryEditor("TrustManager").GetKey(TM.MyLicense.RegistryKey))
+    End Sub
+
+End Class
