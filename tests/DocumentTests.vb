@@ -88,4 +88,45 @@ Public Class DocumentTests
         Assert.Equal("Tax return received", File.ReadAllText(ReportsDB.CreateDocumentPath(TrustID, "Letter from IRD.txt")))
     End Sub
 
+    <Fact>
+    Public Sub TasksGiftLetterIsMadeWithANewGiftingAndItsFollowUpTask()
+        Connect()
+        PlaceDefaultTemplates()
+        TM.CopyDocumentTemplates(False)
+        Dim GiftLetter As String = Path.Combine(WordDocument.TemplateDirectory.FullName, "Gift Letter.tmt")
+        Dim Template As WordDocument = WordDocument.Create(GiftLetter)
+        Template.FollowUpTasks.Add(TrustsDB.AlertDB.AlertTypes.Interview)
+        Template.SaveToDisk()
+        Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
+        TM.Database.OpenConnection()
+        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
+        TrustsDB.CalendarDB.AddItem(TM.Database, TrustID, "ToAction", 0, "Annual gifting", Date.Today.AddDays(-1), False)
+        TM.Database.CloseConnection()
+        Dim Wizard As Action(Of Form) = Sub(F As Form)
+                                            Dim Steps As Reporting.CreateDocWizardForm = CType(F, Reporting.CreateDocWizardForm)
+                                            Steps.BtnNext.PerformClick()
+                                            Steps.PnlStep.Controls(0).Controls.OfType(Of Button).Single().PerformClick()
+                                            Steps.BtnNext.PerformClick()
+                                            Steps.BtnNext.PerformClick()
+                                        End Sub
+        Dim NewGift As Action(Of Form) = Sub(F As Form)
+                                             Dim Gift As SelectGiftForm = CType(F, SelectGiftForm)
+                                             Gift.RadCreate.Checked = True
+                                             Gift.TxtDesc.Text = "Gifting for this year"
+                                             Gift.TxtAmount1.Text = "20000"
+                                             Gift.BtnOkay.PerformClick()
+                                         End Sub
+        Using D As New Dialogs(Wizard, NewGift, Dialogs.Press("BtnOK"), Dialogs.Press("BtnOkay"))
+            TM.CheckForAlerts(True, False)
+            SelectItem(TM.FrmCalendarAlert.LstAlerts, "Annual gifting")
+            TM.FrmCalendarAlert.MIGenerate.PerformClick()
+            Assert.StartsWith("These documents were created", D.Messages.Single())
+        End Using
+        Assert.Equal(20000.0, CDbl(Query("select ItemValueForPerson1 from TrustGift")(0)(0)))
+        Dim Letter As String = ReportsDB.CreateDocumentPath(TrustID, CStr(Query("select FileName from Document")(0)(0)))
+        Assert.Contains("$20,000.00", File.ReadAllText(Letter))
+        Assert.True(CBool(Query("select HasGeneratedDocumentation from Calendar where Notes='Annual gifting'")(0)(0)))
+        Assert.Equal(1, Query("select * from Calendar where AlertItemRef='Interview'").Count)
+    End Sub
+
 End Class

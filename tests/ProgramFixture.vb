@@ -54,6 +54,14 @@ Public MustInherit Class ProgramFixture
         TM.Database.CloseConnection()
     End Function
 
+    ''' <summary>The build's default templates, laid out for the program to copy in, as an install has them.</summary>
+    Protected Sub PlaceDefaultTemplates()
+        Dim Defaults As DirectoryInfo = TrustReports.CustomReports.WordDocument._InstallTemplateDefaultsDirectory
+        For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "_DocTemplates"))
+            File.Copy(Template, Path.Combine(Defaults.FullName, Path.GetFileName(Template)), True)
+        Next
+    End Sub
+
     ''' <summary>Runs a query on the program's connection and gives back its rows.</summary>
     Protected Function Query(ByVal SQL As String) As DataRowCollection
         TM.Database.OpenConnection()

@@ -67,10 +67,7 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub DefaultTemplatesAreCopiedOnce()
-        Dim Defaults As DirectoryInfo = TrustReports.CustomReports.WordDocument._InstallTemplateDefaultsDirectory
-        For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "_DocTemplates"))
-            File.Copy(Template, Path.Combine(Defaults.FullName, Path.GetFileName(Template)), True)
-        Next
+        PlaceDefaultTemplates()
         Assert.Equal("Trust Manager has automatically created one document template for use at this installation", TM.CopyDocumentTemplates(False))
         Dim Templates As String = Path.Combine(Folder, "DocumentTemplates")
         Assert.True(File.Exists(Path.Combine(Templates, "Gift Letter.tmt")))
