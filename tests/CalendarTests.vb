@@ -81,4 +81,18 @@ Public Class CalendarTests
         Assert.True(CBool(Task("Old note")("Deleted")))
     End Sub
 
+    <Fact>
+    Public Sub AutomaticAlertsStopOnceTheUserSuppressesThem()
+        Connect()
+        AddTask(AddTrust("Lee Family Trust", AddPerson("Ann", "Lee")), "Call Ann", Date.Today.AddDays(-1))
+        TM.CheckForAlerts(False, False)
+        Assert.True(TM.FrmCalendarAlert.Visible)
+        TM.FrmCalendarAlert.ChkNeverShowAlerts.Checked = True
+        Assert.Null(TM.FrmCalendarAlert)
+        TM.CheckForAlerts(False, False)
+        Assert.Null(TM.FrmCalendarAlert)
+        TM.CheckForAlerts(True, False)
+        Assert.Equal("Call Ann", TM.FrmCalendarAlert.LstAlerts.Items(0).Text)
+    End Sub
+
 End Class

@@ -103,22 +103,31 @@ Public Class TrustFormTests
     End Sub
 
     <Fact>
-    Public Sub NotificationsAreAddedCheckedAndDeletedFromTheTrust()
+    Public Sub NotificationsAreAddedCheckedEditedAndDeletedFromTheTrust()
         Connect()
         Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
         Dim AddCall As Action(Of Form) = Sub(F As Form)
                                              Dim Notification As AddNotificationForm = CType(F, AddNotificationForm)
                                              Notification.BtnSave.PerformClick()
                                              Notification.TxtFreeText.Text = "Call Ann"
+                                             Notification.DrpTypes.SelectedValue = "Interview"
                                              Notification.DTPWhenoccurs.Value = New Date(2030, 5, 1, 9, 0, 0)
                                              Notification.BtnSave.PerformClick()
                                          End Sub
         Dim Deleted As ArrayList = Nothing
-        Using D As New Dialogs(AddCall, Dialogs.Press("BtnOK")), F As EditTrustForm = OpenTrust(TrustID)
+        Dim EditCall As Action(Of Form) = Sub(F As Form)
+                                              CType(F, AddNotificationForm).TxtFreeText.Text = "Call Ann again"
+                                              CType(F, AddNotificationForm).BtnSave.PerformClick()
+                                          End Sub
+        Using D As New Dialogs(AddCall, Dialogs.Press("BtnOK"), EditCall), F As EditTrustForm = OpenTrust(TrustID)
             AddHandler F.NotificationsChanged, Sub(Days As ArrayList) Deleted = Days
             Click(F.BtnAddAlert)
             Assert.Equal("Please enter a description", D.Messages.Single().Trim())
             Assert.Equal("Call Ann", CStr(Query("select Notes from Calendar where TrustID=" & TrustID)(0)(0)))
+            DoubleClickItem(F.LVAlerts, F.LVAlerts.Items(0).Text)
+            Dim Edited As DataRow = Query("select * from Calendar where TrustID=" & TrustID)(0)
+            Assert.Equal("Call Ann again", CStr(Edited("Notes")))
+            Assert.Equal("Interview", CStr(Edited("AlertItemRef")))
             SelectItem(F.LVAlerts, F.LVAlerts.Items(0).Text)
             Click(F.BtnDeleteAlert)
         End Using

@@ -75,6 +75,7 @@ Public Class AddNotificationForm
 
             Admin.SetDropDown(DrpTrusts, Conversion.ToInteger(dr("TrustID")))
             Admin.SetDropDown(DrpTypes, Conversion.ToText(dr("AlertItemRef")))
+            AlertItemRef = Conversion.ToText(dr("AlertItemRef"))
             TxtFreeText.Text = Conversion.ToText(dr("Notes"))
             DTPWhenoccurs.Value = Conversion.ToDate(dr("WhenOccurs"))
             ' The Active box is the inverse of the stored Deleted flag. Save writes it back the
