@@ -27,8 +27,11 @@ Public Class AdminTests
                                           Settings.BtnSave.PerformClick()
                                           Settings.TxtCompanyName.Text = "Ng & Partners"
                                           Settings.TxtBackupPath.Text = NewBackup
+                                          Settings.TabControl1.SelectedTab = Settings.TabDocuments
+                                          Settings.LblFont.Refresh()
                                           Settings.BtnSave.PerformClick()
                                       End Sub
+        TM.ShowConsole()
         Using D As New Dialogs(Edit, Dialogs.Press("BtnOK"), Dialogs.Press("BtnOK"))
             TM.EditSettings()
             Assert.Equal("Please specify your company name", D.Messages(0).Trim())
@@ -37,6 +40,9 @@ Public Class AdminTests
         Assert.True(Directory.Exists(NewBackup))
         Assert.Equal(NewBackup, TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.BackupPath, ""))
         Assert.Contains("Ng &amp; Partners", File.ReadAllText(SettingsFile))
+        ' The document font shown on its tab is the one saved, and the console is opened afresh.
+        Assert.Contains("<Size>10</Size>", TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DocumentFont))
+        Assert.Single(Application.OpenForms.OfType(Of ConsoleForm2))
     End Sub
 
     <Fact>

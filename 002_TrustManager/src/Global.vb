@@ -701,7 +701,7 @@ Module [Global]
 
             'Initialise the console
             If Not FrmConsole Is Nothing AndAlso Not FrmConsole.IsDisposed Then
-                FrmConsole.Close()
+                FrmConsole.Dispose()
                 FrmConsole = New ConsoleForm2()
                 Dim CurrentVersion As New System.Version(ToInteger(Application.ProductVersion.Split("."c)(0)), ToInteger(Application.ProductVersion.Split("."c)(1)))
                 FrmConsole.Text = "SydaRa Trust Manager v" & CurrentVersion.Major & "." & CurrentVersion.Minor

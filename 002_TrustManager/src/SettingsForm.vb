@@ -31,6 +31,7 @@ Public Class SettingsForm
 
     'Field Font Def
     Private FontDefault As New Font("Times New Roman", 10, FontStyle.Regular, GraphicsUnit.Point)
+    Private DocumentFont As Font
     Private OriginalDBPath As String
 
 #End Region
@@ -94,6 +95,7 @@ Public Class SettingsForm
                 TmpFont = FontDefault
             End Try
 SetFont:
+            DocumentFont = TmpFont
             LblFont.Font = TmpFont
             LblFont.Text = TmpFont.Name
 
@@ -379,7 +381,7 @@ SetFont:
                 Settings.SetSetting(SettingType.DaysBeforeRemindingDocumentationFollowup, TxtReminderDays.Text)
                 Settings.SetSetting(SettingType.AutomaticallyCreateFirstTask, ChkAutomaticallyCreateMeeting.Checked.ToString)
 
-                Dim Font As New BBSFont(LblFont.Font)
+                Dim Font As New BBSFont(DocumentFont)
 
                 Dim FontXML As XmlElement
 
@@ -470,7 +472,7 @@ SetFont:
 
             ' Starts the dialog from the current font. The result of ShowDialog is not checked, so
             ' on Cancel the label keeps that starting font.
-            Dialog.Font = LblFont.Font
+            Dialog.Font = DocumentFont
 
             Dialog.ShowDialog()
 
@@ -486,6 +488,7 @@ SetFont:
 
         LblFont.Text = TmpFont.Name
         LblFont.Font = TmpFont
+        DocumentFont = TmpFont
     End Sub
 
     Private Sub BtnBrowseBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBrowseBackup.Click

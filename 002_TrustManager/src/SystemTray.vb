@@ -31,6 +31,7 @@ Public Class SystemTray
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            If Not SystemTrayIcon Is Nothing Then SystemTrayIcon.Dispose()
         End If
         MyBase.Dispose(disposing)
         ' Application.Run was started without a form, so the message loop has to be ended
