@@ -64,9 +64,8 @@ Public Class DocumentTests
                                             Upload.TxtNotes.Text = "2029 return"
                                             Upload.BtnSave.PerformClick()
                                         End Sub
-        Dim ChooseTrust As Action(Of Form) = Sub(F As Form) DoubleClickItem(CType(F, SearchTrustForm).CtlSearch.LstTrusts, "Lee Family Trust")
         TM.LoadLicense()
-        Using D As New Dialogs(Import, ChooseTrust, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
+        Using D As New Dialogs(Import, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As New ConsoleForm2
             Main.Show()
             Main.MMImportDocument.PerformClick()
             Assert.Equal("No file has been specified", D.Messages.Single())
@@ -76,7 +75,7 @@ Public Class DocumentTests
                                                  CType(F, UploadDocForm).BtnSave.PerformClick()
                                                  CType(F, UploadDocForm).BtnCancel.PerformClick()
                                              End Sub
-        Using D As New Dialogs(ImportAgain, ChooseTrust, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
+        Using D As New Dialogs(ImportAgain, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As New ConsoleForm2
             Main.Show()
             Main.MMImportDocument.PerformClick()
             Assert.StartsWith("You have already imported a file with this name", D.Messages.Single())

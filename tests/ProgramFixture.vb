@@ -32,6 +32,9 @@ Public MustInherit Class ProgramFixture
         Next
         If TM.Database IsNot Nothing Then TM.Database.Dispose()
         TM.Database = Nothing
+        ' The settings may have been pointed at files in the folder: the other tests keep theirs in memory.
+        TrustsDB.Global.LocalSettings.PathToSettingsFile = ""
+        TrustsDB.Global.Settings.PathToSettingsFile = ""
         Directory.Delete(Folder, True)
     End Sub
 
@@ -61,6 +64,11 @@ Public MustInherit Class ProgramFixture
             File.Copy(Template, Path.Combine(Defaults.FullName, Path.GetFileName(Template)), True)
         Next
     End Sub
+
+    ''' <summary>Answers SearchTrustForm by double-clicking the named trust.</summary>
+    Protected Shared Function ChooseTrust(ByVal Name As String) As Action(Of Form)
+        Return Sub(F As Form) DoubleClickItem(CType(F, TrustManager.SearchTrustForm).CtlSearch.LstTrusts, Name)
+    End Function
 
     ''' <summary>Runs a query on the program's connection and gives back its rows.</summary>
     Protected Function Query(ByVal SQL As String) As DataRowCollection

@@ -17,11 +17,6 @@ Public Class TrustFormTests
                End Sub
     End Function
 
-    ''' <summary>Answers SearchTrustForm by double-clicking the named trust.</summary>
-    Private Shared Function ChooseTrust(ByVal Name As String) As Action(Of Form)
-        Return Sub(F As Form) DoubleClickItem(CType(F, SearchTrustForm).CtlSearch.LstTrusts, Name)
-    End Function
-
     Private Shared Function OpenTrust(ByVal TrustID As Integer, Optional ByVal ClientID1 As Integer = 0) As EditTrustForm
         Dim F As New EditTrustForm
         F.TrustID = TrustID
