@@ -88,4 +88,30 @@ Public Class AdminTests
         Assert.Equal("", New SydaRa.RegistryEditor("TrustManager").GetKey(TM.MyLicense.RegistryKey))
     End Sub
 
+    <Fact>
+    Public Sub FullLogIsOfferedUntilTheUserAsksNotToBeNotified()
+        Dim Log As String = Path.Combine(Folder, "TrustManagerLog.txt")
+        TM.SetupTraceListener(Log)
+        Dim Offered As Integer
+        Dim ClearAndNeverNotify As Action(Of Form) = Sub(F As Form)
+                                                         Offered += 1
+                                                         F.Controls.OfType(Of CheckBox).Single().Checked = True
+                                                         F.Controls.OfType(Of Button).First(Function(B) B.Text = "Clear Log").PerformClick()
+                                                         F.Close()
+                                                     End Sub
+        Try
+            Using D As New Dialogs(ClearAndNeverNotify)
+                ' Twice the log's 30,000 bytes, in lines as the program writes them.
+                For Line As Integer = 1 To 2 * 30000 \ 100
+                    Trace.WriteLine(New String("x"c, 100))
+                Next
+            End Using
+            Assert.Equal(1, Offered)
+            Assert.InRange(New FileInfo(Log).Length, 0, 30000)
+            Assert.Equal("False", TrustsDB.Global.LocalSettings.GetSetting(TrustsDB.Global.LocalSettingType.PromptWhenLogFull))
+        Finally
+            Trace.Listeners.Remove(TM.FileTrace)
+        End Try
+    End Sub
+
 End Class
