@@ -122,14 +122,16 @@ Public Class UploadDocForm
 
         Dim filename As String = Path.GetFileName(TxtFile.Text)
 
-        ' Checked before the record is written, so a refused name leaves no record behind.
-        Dim existing As New FileInfo(ReportsDB.CreateDocumentPath(TrustID, filename))
-        If existing.Exists Then
-            MessageBox.ShowMessage("You have already imported a file with this name '" & existing.FullName & "'. Please select another.", MessageBox.Buttons.Yes, Nothing)
-            Exit Sub
-        End If
-
+        Dim docPath As String
         Try
+            ' Checked before the record is written, so a refused name leaves no record behind.
+            docPath = ReportsDB.CreateDocumentPath(TrustID, filename)
+            Dim existing As New FileInfo(docPath)
+            If existing.Exists Then
+                MessageBox.ShowMessage("You have already imported a file with this name '" & existing.FullName & "'. Please select another.", MessageBox.Buttons.Yes, Nothing)
+                Exit Sub
+            End If
+
             [Global].Database.OpenConnection()
             ' The record is written before the copy. The returned ID replaces DocumentID and is
             ' what the cleanup below deletes.
@@ -143,13 +145,11 @@ Public Class UploadDocForm
 
         Try
 
-            Dim docPath As String
             Dim name As String
             If Path.HasExtension(filename) Then
                 name = Path.GetExtension(filename)
             End If
 
-            docPath = ReportsDB.CreateDocumentPath(TrustID, filename)
             ' The trust's folder in the store may not exist yet, so it is created on demand.
             Dim fol As New DirectoryInfo(Path.GetDirectoryName(docPath))
             If Not fol.Exists Then
