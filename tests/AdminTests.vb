@@ -58,9 +58,7 @@ Public Class AdminTests
                                               Staff.BtnSave.PerformClick()
                                               Staff.BtnClose.PerformClick()
                                           End Sub
-        TM.LoadLicense()
-        Using D As New Dialogs(AddStaff, Dialogs.Press("BtnOK")), Main As New ConsoleForm2
-            Main.Show()
+        Using D As New Dialogs(AddStaff, Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
             Main.MMManageStaff.PerformClick()
             Assert.Equal("Please enter a name for this staff member", D.Messages.Single())
         End Using

@@ -9,12 +9,6 @@ Imports TM = TrustManager.Global
 Public Class CalendarTests
     Inherits ProgramFixture
 
-    Private Sub AddTask(ByVal TrustID As Integer, ByVal Notes As String, ByVal WhenOccurs As Date)
-        TM.Database.OpenConnection()
-        TrustsDB.CalendarDB.AddItem(TM.Database, TrustID, "ToAction", 0, Notes, WhenOccurs, False)
-        TM.Database.CloseConnection()
-    End Sub
-
     Private Function Task(ByVal Notes As String) As DataRow
         Return Query("select * from Calendar where Notes='" & Notes & "'")(0)
     End Function
@@ -29,9 +23,7 @@ Public Class CalendarTests
         TM.Database.OpenConnection()
         TrustsDB.CalendarDB.ProcessItem(TM.Database, Done)
         TM.Database.CloseConnection()
-        TM.LoadLicense()
-        Using D As New Dialogs, Main As New ConsoleForm2
-            Main.Show()
+        Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
             Main.TBCalendar.PerformClick()
             Click(Main.CtlSearchCalendar.BtnNextNotification)
             Assert.Equal("1 March 2030 to 1 April 2030", Main.CtlCalendar.LblTitle.Text)

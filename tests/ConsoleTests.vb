@@ -10,14 +10,6 @@ Imports TM = TrustManager.Global
 Public Class ConsoleTests
     Inherits ProgramFixture
 
-    ''' <summary>The console as the start leaves it, with the licence loaded.</summary>
-    Private Function OpenConsole() As ConsoleForm2
-        TM.LoadLicense()
-        Dim Main As New ConsoleForm2
-        Main.Show()
-        Return Main
-    End Function
-
     <Fact>
     Public Sub NewTrustOpensUntilTheTrialIsUsedUp()
         Connect()
@@ -86,9 +78,7 @@ Public Class ConsoleTests
     Public Sub DebtBackTabPrintsTheTransactionsSummaryThroughTheConsole()
         Connect()
         Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
-        TM.Database.OpenConnection()
-        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
-        TM.Database.CloseConnection()
+        AddHouse(TrustID)
         Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
             CallPrivate(Main, "EditTrust", TrustID, 0)
             Click(OpenForm(Of EditTrustForm).CtlTrustItems.BtnPrintTransactions)

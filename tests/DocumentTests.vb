@@ -36,9 +36,7 @@ Public Class DocumentTests
                                           Editor.MMSave.PerformClick()
                                           Editor.MMExit.PerformClick()
                                       End Sub
-        TM.LoadLicense()
-        Using D As New Dialogs(Sub(F As Form) F.Close(), Edit), Main As New ConsoleForm2
-            Main.Show()
+        Using D As New Dialogs(Sub(F As Form) F.Close(), Edit), Main As ConsoleForm2 = OpenConsole()
             DocumentsMenu(Main, "Create a new document precedent...")
             Assert.Equal({"[Microsoft Word Required]", "[Invalid Data]"}, D.Messages)
             Dim Entries As IEnumerable(Of MenuItem) = Main.MIDocuments.MenuItems.Cast(Of MenuItem)
@@ -64,9 +62,7 @@ Public Class DocumentTests
                                             Upload.TxtNotes.Text = "2029 return"
                                             Upload.BtnSave.PerformClick()
                                         End Sub
-        TM.LoadLicense()
-        Using D As New Dialogs(Import, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As New ConsoleForm2
-            Main.Show()
+        Using D As New Dialogs(Import, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
             Main.MMImportDocument.PerformClick()
             Assert.Equal("No file has been specified", D.Messages.Single())
         End Using
@@ -75,8 +71,7 @@ Public Class DocumentTests
                                                  CType(F, UploadDocForm).BtnSave.PerformClick()
                                                  CType(F, UploadDocForm).BtnCancel.PerformClick()
                                              End Sub
-        Using D As New Dialogs(ImportAgain, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As New ConsoleForm2
-            Main.Show()
+        Using D As New Dialogs(ImportAgain, ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
             Main.MMImportDocument.PerformClick()
             Assert.StartsWith("You have already imported a file with this name", D.Messages.Single())
         End Using
@@ -97,10 +92,8 @@ Public Class DocumentTests
         Template.FollowUpTasks.Add(TrustsDB.AlertDB.AlertTypes.Interview)
         Template.SaveToDisk()
         Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
-        TM.Database.OpenConnection()
-        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
-        TrustsDB.CalendarDB.AddItem(TM.Database, TrustID, "ToAction", 0, "Annual gifting", Date.Today.AddDays(-1), False)
-        TM.Database.CloseConnection()
+        AddHouse(TrustID)
+        AddTask(TrustID, "Annual gifting", Date.Today.AddDays(-1))
         Dim Wizard As Action(Of Form) = Sub(F As Form)
                                             Dim Steps As Reporting.CreateDocWizardForm = CType(F, Reporting.CreateDocWizardForm)
                                             Steps.BtnNext.PerformClick()

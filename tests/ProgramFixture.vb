@@ -57,6 +57,27 @@ Public MustInherit Class ProgramFixture
         TM.Database.CloseConnection()
     End Function
 
+    ''' <summary>A 150,000 advance to the trust from client 1, the house.</summary>
+    Protected Sub AddHouse(ByVal TrustID As Integer)
+        TM.Database.OpenConnection()
+        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
+        TM.Database.CloseConnection()
+    End Sub
+
+    Protected Sub AddTask(ByVal TrustID As Integer, ByVal Notes As String, ByVal WhenOccurs As Date)
+        TM.Database.OpenConnection()
+        TrustsDB.CalendarDB.AddItem(TM.Database, TrustID, "ToAction", 0, Notes, WhenOccurs, False)
+        TM.Database.CloseConnection()
+    End Sub
+
+    ''' <summary>The console as the start leaves it, with the licence loaded.</summary>
+    Protected Function OpenConsole() As TrustManager.ConsoleForm2
+        TM.LoadLicense()
+        Dim Main As New TrustManager.ConsoleForm2
+        Main.Show()
+        Return Main
+    End Function
+
     ''' <summary>The build's default templates, laid out for the program to copy in, as an install has them.</summary>
     Protected Sub PlaceDefaultTemplates()
         Dim Defaults As DirectoryInfo = TrustReports.CustomReports.WordDocument._InstallTemplateDefaultsDirectory
@@ -81,7 +102,7 @@ End Class
 
 ''' <summary>
 ''' Answers the program's modal dialogs as a user does: a timer on the test's thread ticks inside
-''' each ShowDialog loop, hands every new modal form to the next answer in turn (with none left it
+''' each ShowDialog loop, hands the newest modal form to the next answer in turn (with none left it
 ''' closes the form) and keeps the text of each of the program's message boxes.
 ''' </summary>
 Public Class Dialogs
@@ -177,7 +198,6 @@ Public Module UserInput
 
     ''' <summary>Selects the list's one item whose text is given.</summary>
     Public Sub SelectItem(ByVal List As ListView, ByVal Text As String)
-        List.CreateControl()
         Dim Handle As IntPtr = List.Handle ' a list on a tab page not shown selects nothing until it has one
         List.SelectedItems.Clear()
         List.Items.Cast(Of ListViewItem).First(Function(I) I.Text = Text).Selected = True

@@ -79,8 +79,8 @@ Public Class ProgramTests
     Private Function OpenWithTrust(ByRef TrustID As Integer) As SydaRa.DB.MSAccess
         Connect()
         TrustID = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
+        AddHouse(TrustID)
         TM.Database.OpenConnection()
-        TM.Database.RunSQL("insert into TrustItem (TrustID, ItemDescription, ItemValueForPerson1, WhenCreated) values (" & TrustID & ", 'House', 150000, #5 Jan 2024#)")
         Return TM.Database
     End Function
 
