@@ -149,20 +149,7 @@ Namespace ClientView
         ''' position.
         ''' </summary>
         Protected Sub BindColumns(ByRef LV As BaseListView, ByVal Cols As ArrayList)
-
-            LV.Items.Clear()
-            LV.Columns.Clear()
-            Dim i As Integer
-            For i = 0 To Cols.Count - 1
-                Dim C As ListViewColumn = Cols(i)
-                LV.ColumnTypes(i) = C.ColumnType
-                Dim CH As New ColumnHeader
-                With CH
-                    .Text = C.Name
-                    .Width = C.Width
-                End With
-                LV.Columns.Add(CH)
-            Next
+            TrustView.BaseListViewBinding.BindColumns(LV, Cols)
         End Sub
 
 

@@ -123,7 +123,7 @@ Namespace TrustView
         ''' included. Column i's type is stored at index i to match the header added in the same
         ''' position.
         ''' </summary>
-        Protected Sub BindColumns(ByRef LV As BaseListView, ByVal Cols As ArrayList)
+        Protected Friend Shared Sub BindColumns(ByRef LV As BaseListView, ByVal Cols As ArrayList)
 
             LV.Items.Clear()
             LV.Columns.Clear()
