@@ -18,21 +18,26 @@ Public Class DocumentTests
     <Fact>
     Public Sub PrecedentIsCheckedSavedAndBindingABookmarkMarksItUnsaved()
         Connect()
+        PlaceDefaultTemplates()
+        TM.CopyDocumentTemplates(False)
         Dim Method As String = ""
         Dim UnsavedAfterBinding As Boolean
         Dim Edit As Action(Of Form) = Sub(F As Form)
                                           Dim Editor As CustomReports.ViewDocumentsForm = CType(F, CustomReports.ViewDocumentsForm)
                                           Editor.MMSave.PerformClick()
                                           Editor.TxtName.Text = "Deed of Gift"
-                                          File.WriteAllText(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift - Single Client.doc"), "Dear [[Greeting]]" & vbCrLf)
+                                          File.WriteAllText(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift - Single Client.doc"), "You gave [[GiftValue]]" & vbCrLf)
                                           Dim Template As CustomReports.SetBindings = Editor.ClientTemplate1
                                           ClickLink(Template.BtnReloadBookmarks)
                                           Editor.MMSave.PerformClick()
-                                          SelectItem(Template.LstBookmarks, "Greeting")
+                                          SelectItem(Template.LstBookmarks, "GiftValue")
                                           Dim Binding As ListViewItem = Template.LstClient1.LstBindings.Items(0)
                                           Method = CStr(Binding.Tag)
                                           SelectItem(Template.LstClient1.LstBindings, Binding.Text)
                                           UnsavedAfterBinding = Editor.Text.EndsWith("*")
+                                          Editor.MMSave.PerformClick()
+                                          ' The bookmark still selected stays with this precedent when another is opened.
+                                          Editor.MMOpen.MenuItems.Cast(Of MenuItem).First(Function(M) M.Text = "Gift Letter").PerformClick()
                                           Editor.MMSave.PerformClick()
                                           Editor.MMExit.PerformClick()
                                       End Sub
@@ -45,8 +50,10 @@ Public Class DocumentTests
         Assert.True(UnsavedAfterBinding)
         Dim Saved As WordDocument = WordDocument.Create(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift.tmt"))
         Dim Bound As WordDocument.BookmarkBinding = Saved.Client1Document.BookMarkBindings.Cast(Of WordDocument.BookmarkBinding).Single()
-        Assert.Equal("Greeting", Bound.BookmarkName)
+        Assert.Equal("GiftValue", Bound.BookmarkName)
         Assert.Equal(Method, Bound.BindingMethodName)
+        Dim GiftLetter As WordDocument = WordDocument.Create(Path.Combine(WordDocument.TemplateDirectory.FullName, "Gift Letter.tmt"))
+        Assert.Contains(GiftLetter.Client1Document.BookMarkBindings.Cast(Of WordDocument.BookmarkBinding), Function(B) B.BookmarkName = "GiftValue" AndAlso B.BindingMethodName = "Client1GiftValue")
     End Sub
 
     <Fact>

@@ -150,4 +150,13 @@ Public Class TrustReportsTests
         Assert.Equal("Ann Lee", NoGift.ClientListAndSeperated)
     End Sub
 
+    <Fact>
+    Public Sub LinesTypedUnderMonoAreJoinedWithCommas()
+        Dim Trust As DataRow = TrustDB.GetTrust(Db, TrustID).Rows(0)
+        Trust("Beneficiaries") = "Their children" & vbLf & "Their grandchildren"
+        Trust("Settlors") = "Ann Lee" & vbCrLf & "Bob Lee"
+        Dim Parser As New DatabaseParser(Trust, Person(AnnID), Nothing, Nothing, Date.Today, "Lee & Co", "1 Queen St" & vbLf & "Auckland")
+        Assert.Equal({"1 Queen St, Auckland", "Their children, Their grandchildren", "Ann Lee, Bob Lee"}, {Parser.MyCompanyAddressCommaSeperated, Parser.BeneficiaryListCommaSeperated, Parser.SettlorListCommaSeperated})
+    End Sub
+
 End Class

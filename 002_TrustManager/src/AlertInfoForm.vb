@@ -268,8 +268,10 @@ Public Class AlertInfoForm
                 Select Case MessageBox.ShowMessage("This notification has not had documentation generated for it. Would you like to generate the documentation now?", MessageBox.Buttons.YesNoCancel, Nothing)
                     Case MessageBox.MsgResult.Yes
                         RaiseEvent RunDocumentWizard(SydaRa.Conversion.ToInteger(DR("TrustID")), SydaRa.Conversion.ToText(DR("AlertItemRef")), CalendarID)
-                        ' Execution continues past Close into the refresh and events below.
-                        Me.Close()
+                        ' The form closes once the menu's event has finished, as Mono still
+                        ' finishes the mouse release on the list. The refresh and events below run
+                        ' first.
+                        Me.BeginInvoke(New MethodInvoker(AddressOf Close))
                     Case MessageBox.MsgResult.No
                         Try
                             Database.OpenConnection()
@@ -386,12 +388,13 @@ Public Class AlertInfoForm
             RaiseEvent TaskChangedForTrust(intTrustID)
         Next
         ' Worked out before RefreshCurrentView, because the refresh changes the list's
-        ' contents. When every row was selected, the form closes.
+        ' contents. When every row was selected, the form closes once the menu's event has
+        ' finished.
         Dim RemovingAll As Boolean = LstAlerts.SelectedItems.Count = LstAlerts.Items.Count
         Try
             RaiseEvent DayChanged(Today, IncludePreviousDates)
             RefreshCurrentView()
-            If RemovingAll Then Close()
+            If RemovingAll Then Me.BeginInvoke(New MethodInvoker(AddressOf Close))
         Catch ex As Exception
             System.Diagnostics.Trace.WriteLine(ex.ToString)
         End Try

@@ -33,16 +33,10 @@ Public Class BaseLinkLabel
     End Sub
 
     ''' <summary>
-    ''' Mono clips the end of a link label's text, and draws and hit-tests it only when it is
-    ''' aligned to the left. So the text is drawn here, and for any other alignment a click on the
-    ''' label follows its link.
+    ''' Mono clips the end of a link label's text, and hit-tests it where its own layout would put
+    ''' the text, not where it is drawn. So the text is drawn here, and any left click on the label
+    ''' follows its link.
     ''' </summary>
-    Private ReadOnly Property IsLeftAligned() As Boolean
-        Get
-            Return TextAlign = ContentAlignment.TopLeft OrElse TextAlign = ContentAlignment.MiddleLeft OrElse TextAlign = ContentAlignment.BottomLeft
-        End Get
-    End Property
-
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim Flags As TextFormatFlags = TextFormatFlags.WordBreak
         Select Case TextAlign
@@ -54,8 +48,10 @@ Public Class BaseLinkLabel
             Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight : Flags = Flags Or TextFormatFlags.Bottom
         End Select
         OnPaintBackground(e)
+        Dim TextColor As Color = LinkColor
+        If Not Enabled Then TextColor = DisabledLinkColor
         Using LinkFont As New Font(Font, FontStyle.Underline)
-            TextRenderer.DrawText(e.Graphics, Text, LinkFont, ClientRectangle, If(Enabled, LinkColor, DisabledLinkColor), Flags)
+            TextRenderer.DrawText(e.Graphics, Text, LinkFont, ClientRectangle, TextColor, Flags)
         End Using
     End Sub
 
@@ -70,7 +66,7 @@ Public Class BaseLinkLabel
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         _LinkClickRaised = False
         MyBase.OnMouseUp(e)
-        If Not _LinkClickRaised AndAlso Not IsLeftAligned AndAlso Enabled AndAlso e.Button = MouseButtons.Left AndAlso Links.Count > 0 Then OnLinkClicked(New LinkLabelLinkClickedEventArgs(Links(0)))
+        If Not _LinkClickRaised AndAlso Enabled AndAlso e.Button = MouseButtons.Left AndAlso Links.Count > 0 Then OnLinkClicked(New LinkLabelLinkClickedEventArgs(Links(0)))
     End Sub
 
 End Class

@@ -589,27 +589,12 @@ Module [Global]
                 ' The form is built once and reused until it is disposed.
                 ' FrmCalendarAlert_Disposed then clears it, so the sound can play at most once per
                 ' form instance.
+                Dim IsNewForm As Boolean = FrmCalendarAlert Is Nothing
                 If FrmCalendarAlert Is Nothing Then
 
                     FrmCalendarAlert = New AlertInfoForm()
                     FrmCalendarAlert.FadeOutOnClose = False
                     FrmCalendarAlert.HasNotifiedDragDrop = True
-
-                    'Reposition if the previous position was out of view
-                    Dim LeftPos As Integer = SystemInformation.WorkingArea.Left
-                    ' With a working area of left 0 and width 1920 and a form 400 wide, the form
-                    ' sits at left 1520, against the right edge.
-                    If LeftPos > 0 Then
-                        FrmCalendarAlert.Left = LeftPos
-                    Else
-                        FrmCalendarAlert.Left = SystemInformation.WorkingArea.Width - FrmCalendarAlert.Width
-                    End If
-                    Dim TopPos As Integer = SystemInformation.WorkingArea.Top
-                    If TopPos > 0 Then
-                        FrmCalendarAlert.Top = TopPos
-                    Else
-                        FrmCalendarAlert.Top = SystemInformation.WorkingArea.Height - FrmCalendarAlert.Height
-                    End If
 
                     If PlaySound And ToBoolean(LocalSettings.GetSetting(LocalSettingType.PlaySoundOnAlert, "")) Then
                         Try
@@ -627,6 +612,24 @@ Module [Global]
                 FrmCalendarAlert.DisplayBeforeDate(Date.Now.Date.AddDays(2).AddSeconds(-1))
                 FrmCalendarAlert.MaxOpacity = 1
                 FrmCalendarAlert.FadeIn()
+                ' A new form is placed once shown, from the size Mono has laid it out at.
+                If IsNewForm Then
+                    'Reposition if the previous position was out of view
+                    Dim LeftPos As Integer = SystemInformation.WorkingArea.Left
+                    ' With a working area of left 0 and width 1920 and a form 400 wide, the form
+                    ' sits at left 1520, against the right edge.
+                    If LeftPos > 0 Then
+                        FrmCalendarAlert.Left = LeftPos
+                    Else
+                        FrmCalendarAlert.Left = SystemInformation.WorkingArea.Width - FrmCalendarAlert.Width
+                    End If
+                    Dim TopPos As Integer = SystemInformation.WorkingArea.Top
+                    If TopPos > 0 Then
+                        FrmCalendarAlert.Top = TopPos
+                    Else
+                        FrmCalendarAlert.Top = SystemInformation.WorkingArea.Height - FrmCalendarAlert.Height
+                    End If
+                End If
                 FrmCalendarAlert.BringToFront()
 
             End If

@@ -161,6 +161,9 @@ Public Class SetBindings
             Exit Sub
         End Try
 
+        ' The last document's bookmark is forgotten first, so clearing the list does not save its
+        ' selection into this document.
+        PreviouslySelectedBookmark = ""
         Me.DocDetails = Details
         Me.UserMustSelectDocument = UserMustSelectDocument
         ' Bookmarks are loaded through the same path as the Reload link, with empty event

@@ -232,9 +232,9 @@ Namespace CustomReports
     End Function
     <FieldDescription(BindingTypes.General, "Company Address (comma seperated)", "Your company address with each field seperated by a comma", False, False)> _
     Public Function MyCompanyAddressCommaSeperated() As String
-      ' Only CR+LF pairs are replaced; a line broken by a lone LF stays on its own line. "1 High
-      ' St" & vbCrLf & "Town" gives "1 High St, Town".
-      Return CompanyAddress.Replace(vbCrLf, ", ")
+      ' A line ends with CR+LF, or with a lone LF where it was typed under Mono. "1 High St" &
+      ' vbCrLf & "Town" gives "1 High St, Town".
+      Return CompanyAddress.Replace(vbCrLf, ", ").Replace(vbLf, ", ")
     End Function
 
 
@@ -404,8 +404,9 @@ Namespace CustomReports
     <FieldDescription(BindingTypes.Trust, "Beneficiary List (comma seperated)", "A comma-seperated list of the beneficiaries associated with this Trust", False, False)> _
     Public Function BeneficiaryListCommaSeperated() As String
       If Not Me.Trust Is Nothing Then
-        ' The stored text is CR+LF separated; the new-line variant below returns it unchanged.
-        Return SydaRa.Conversion.ToText(Me.Trust.Item("Beneficiaries")).Replace(vbCrLf, ", ")
+        ' The stored text is CR+LF (or, typed under Mono, LF) separated; the new-line variant
+        ' below returns it unchanged.
+        Return SydaRa.Conversion.ToText(Me.Trust.Item("Beneficiaries")).Replace(vbCrLf, ", ").Replace(vbLf, ", ")
       End If
     End Function
     <FieldDescription(BindingTypes.Trust, "Beneficiary List (new-line seperated)", "A list of the beneficiaries associated with this Trust, each on a seperate line", False, False)> _
@@ -417,7 +418,7 @@ Namespace CustomReports
     <FieldDescription(BindingTypes.Trust, "Settlor List (comma seperated)", "A comma-seperated list of the settlors associated with this Trust", False, False)> _
     Public Function SettlorListCommaSeperated() As String
       If Not Me.Trust Is Nothing Then
-        Return SydaRa.Conversion.ToText(Me.Trust.Item("Settlors")).Replace(vbCrLf, ", ")
+        Return SydaRa.Conversion.ToText(Me.Trust.Item("Settlors")).Replace(vbCrLf, ", ").Replace(vbLf, ", ")
       End If
     End Function
     <FieldDescription(BindingTypes.Trust, "Settlor List (new-line seperated)", "A list of the settlors associated with this Trust, each on a seperate line", False, False)> _
