@@ -2,9 +2,9 @@ Imports TrustsDB
 Imports TM = TrustManager.Global
 
 ''' <summary>
-''' TrustManager's own jobs: what it does as it starts (the settings check and the database
-''' connection, the version comparison, the monthly backup, the template copy), the console's lists
-''' and the document wizard.
+''' TrustManager's own jobs: the database its installer makes, what it does as it starts (the
+''' settings check and the database connection, the version comparison, the monthly backup, the
+''' template copy), the console's lists and the document wizard.
 ''' </summary>
 Public Class ProgramTests
     Inherits ProgramFixture
@@ -122,6 +122,30 @@ Public Class ProgramTests
         Assert.StartsWith("Lee Family Trust, Trust Summary ", CStr(Document("FileName")))
         Assert.Contains("SUMMARY - LEE FAMILY TRUST", File.ReadAllText(Saved))
         Assert.Contains("House", File.ReadAllText(Saved))
+    End Sub
+
+    <Fact>
+    Public Sub InstallMakesTheDatabaseFromTheTemplateAndKeepsAnExistingOne()
+        Dim Data As String = Path.Combine(Folder, "Data")
+        Directory.CreateDirectory(Data)
+        For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "Data"), "TrustManagerSchema.*")
+            File.Copy(Template, Path.Combine(Data, Path.GetFileName(Template)))
+        Next
+        Dim Listeners As Integer = Trace.Listeners.Count
+        Dim Installer As New TrustManager.BackupDatabaseInstaller
+        Installer.Context = New System.Configuration.Install.InstallContext
+        Installer.Context.Parameters("name") = Folder
+        Installer.Install(New Hashtable)
+        Dim Database As String = Path.Combine(Data, "TrustManager.bbd")
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Data, "TrustManagerSchema.bbdschema")), File.ReadAllBytes(Database))
+        Assert.True(File.Exists(Path.Combine(Data, "TrustManager.bbw")))
+        File.WriteAllText(Database, "in use")
+        Installer.Install(New Hashtable)
+        Assert.Equal("in use", File.ReadAllText(Database))
+        ' The installer leaves its install log's listeners behind: the folder is deleted after the test.
+        While Trace.Listeners.Count > Listeners
+            Trace.Listeners.RemoveAt(Listeners)
+        End While
     End Sub
 
 End Class
