@@ -3,7 +3,7 @@ Imports TrustManager
 Imports TM = TrustManager.Global
 
 ''' <summary>
-''' The jobs of the tray and the Admin menu: the settings, the staff, and
+''' The jobs of the tray and the Admin menu: the settings, the database upgrade, the staff, and
 ''' the licence form.
 ''' </summary>
 Public Class AdminTests
@@ -43,6 +43,40 @@ Public Class AdminTests
         ' The document font shown on its tab is the one saved, and the console is opened afresh.
         Assert.Contains("<Size>10</Size>", TrustsDB.Global.Settings.GetSetting(TrustsDB.Global.SettingType.DocumentFont))
         Assert.Single(Application.OpenForms.OfType(Of ConsoleForm2))
+    End Sub
+
+    <Fact>
+    Public Sub OlderDatabaseIsUpgradedFromTheTemplate()
+        ' A database of an earlier version, its Calendar without the later columns.
+        Dim Old As New SydaRa.DB.MSAccess(DBPath, "", "", "")
+        Old.OpenConnection()
+        Old.RunSQL("drop table Calendar")
+        Old.RunSQL("create table Calendar (CalendarID INTEGER PRIMARY KEY AUTOINCREMENT, TrustID INT, AlertItemRef TEXT(50), Notes TEXT, WhenOccurs DATETIME)")
+        Old.RunSQL("insert into Calendar (TrustID, Notes) values (1, 'kept')")
+        TrustsDB.SettingsDB.UpdateSetting(Old, TrustsDB.SettingsDB.SettingNames.ApplicationVersion, "0.9")
+        Old.Dispose()
+        For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "Data"), "TrustManagerSchema.*")
+            File.Copy(Template, Path.Combine(Folder, Path.GetFileName(Template)))
+        Next
+        Using D As New Dialogs(Dialogs.Press("BtnOK")), F As New SelectDatabaseForm(Folder)
+            F.DBPath = DBPath
+            F.Show()
+            F.BtnUpgrade.PerformClick()
+            Assert.StartsWith("Trust Manager has completed a successful database upgrade", D.Messages.Single())
+        End Using
+        Assert.Single(Directory.GetFiles(Path.Combine(Folder, "backup"), "TrustManager.bbd.bak_beforeupgrade_*"))
+        Connect()
+        TM.Database.OpenConnection()
+        TrustsDB.CalendarDB.ProcessItem(TM.Database, 1)
+        TrustsDB.CalendarDB.MarkDocumentationAsGenerated(TM.Database, 1, True)
+        Dim Version As String = TrustsDB.SettingsDB.GetDBSetting(TM.Database, TrustsDB.SettingsDB.SettingNames.ApplicationVersion)
+        TM.Database.CloseConnection()
+        Dim Item As DataRow = Query("select * from Calendar")(0)
+        Assert.Equal("kept", Item("Notes"))
+        Assert.False(CBool(Item("Deleted")))
+        Assert.True(CBool(Item("HasGeneratedDocumentation")))
+        Dim Running As String() = Application.ProductVersion.Split("."c)
+        Assert.Equal(Running(0) & "." & Running(1), Version)
     End Sub
 
     <Fact>

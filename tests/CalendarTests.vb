@@ -14,14 +14,14 @@ Public Class CalendarTests
     End Function
 
     <Fact>
-    Public Sub CalendarShowsTheNextTaskStillToDoAndChecksItsRange()
+    Public Sub CalendarShowsTheNextTaskNotDeletedAndChecksItsRange()
         Connect()
         Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
-        AddTask(TrustID, "Done already", New Date(2030, 1, 1))
+        AddTask(TrustID, "Deleted already", New Date(2030, 1, 1))
         AddTask(TrustID, "Review gifts", New Date(2030, 3, 1, 10, 0, 0))
-        Dim Done As Integer = CInt(Task("Done already")("CalendarID"))
+        Dim Deleted As Integer = CInt(Task("Deleted already")("CalendarID"))
         TM.Database.OpenConnection()
-        TrustsDB.CalendarDB.ProcessItem(TM.Database, Done)
+        TrustsDB.CalendarDB.DeleteItem(TM.Database, Deleted)
         TM.Database.CloseConnection()
         Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
             Main.TBCalendar.PerformClick()

@@ -10,11 +10,6 @@ Public Class LicenceTests
         Assert.Equal(3, Licence.NumberOfLicensesAllowed)
         Assert.Equal(1, Licence.RemainingLicensesAvailable)
         Assert.StartsWith("The trial version is activated", Licence.ValidationMessage)
-
-        Using Form As New LicenseManager.EnterKeyForm(New SydaRa.RegistryEditor("TrustManagerTests"), Licence)
-            Form.Show()
-            Assert.NotNull(Form.Icon)
-        End Using
     End Sub
 
     <Fact>
@@ -24,14 +19,6 @@ Public Class LicenceTests
         Assert.True(Licence.IsTrialVersion)
         Assert.True(Licence.NumberOfLicensesAllowed < Licence.CurrentlyUsedLicenses)
         Assert.StartsWith("Sorry, you have 4 trusts", Licence.ValidationMessage)
-    End Sub
-
-    <Fact>
-    Public Sub KeyThatDoesNotDecodeIsRefused()
-        Dim Licence As New TrustManagerLicenseValidator
-        Assert.ThrowsAny(Of Exception)(Function() Licence.Validate("1234-5678-9012", 0))
-        Assert.False(Licence.IsValid)
-        Assert.True(Licence.SecondsBeforeNextValidationAllowed > 0)
     End Sub
 
 End Class

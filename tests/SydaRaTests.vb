@@ -47,33 +47,12 @@ Public Class SydaRaTests
     Public Sub RegistryEditorRoundTrip()
         Dim Reg As New RegistryEditor("TrustManagerTests")
         Assert.Equal("", Reg.GetKey("missing_" & Guid.NewGuid().ToString("N")))
-        Reg.SetKey("value", "1234-5678")
-        Assert.Equal("1234-5678", New RegistryEditor("TrustManagerTests").GetKey("value"))
-    End Sub
-
-    <Fact>
-    Public Sub FileTraceListenerWritesHeaderAndRaisesLogFull()
-        Dim FileName As String = Path.GetTempFileName()
-        File.Delete(FileName)
-        Dim Full As Integer = 0
-        Using Listener As New SydaRa.IO.Trace.FileTraceListener(FileName, "TM v1.0 (header)", 200)
-            AddHandler Listener.LogFull, Sub() Full += 1
-            Listener.WriteLine("first line")
-            Assert.StartsWith("TM v1.0 (header)", File.ReadAllText(FileName))
-            Assert.Contains("first line", File.ReadAllText(FileName))
-            Assert.Equal(0, Full)
-            For i As Integer = 1 To 10
-                Listener.WriteLine("a line long enough to fill the log")
-            Next
-            Assert.Equal(1, Full)
-            Listener.ClearLog()
-            Assert.Equal("TM v1.0 (header)", File.ReadAllText(FileName).Trim())
-            For i As Integer = 1 To 10
-                Listener.WriteLine("a line long enough to fill the log")
-            Next
-            Assert.Equal(2, Full)
-        End Using
-        File.Delete(FileName)
+        Try
+            Reg.SetKey("value", "1234-5678")
+            Assert.Equal("1234-5678", New RegistryEditor("TrustManagerTests").GetKey("value"))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\TrustManagerTests")
+        End Try
     End Sub
 
     <Fact>

@@ -82,12 +82,10 @@ Public Class TrustFormTests
         Dim Own As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
         Dim Partners As Integer = AddTrust("Ng Family Trust", AddPerson("Bob", "Ng"))
         Dim Opened As Integer
-        Using D As New Dialogs(ChooseTrust("Lee Family Trust"), Dialogs.Press("BtnOK"), ChooseTrust("Ng Family Trust")), F As EditTrustForm = OpenTrust(Own)
+        Using D As New Dialogs(ChooseTrust("Ng Family Trust")), F As EditTrustForm = OpenTrust(Own)
             AddHandler F.RequestEditTrust, Sub(TrustID As Integer, PersonID As Integer) Opened = TrustID
             F.DrpPartnerType.SelectedIndex = 2
             ClickLink(F.BtnSelectMirrorTrust)
-            Assert.Equal("Please select the Trust that belongs to this client's partner", D.Messages.Single())
-            ClickLink(F.BtnEditPartnerTrust)
             Assert.StartsWith("Ng Family Trust", F.BtnSelectMirrorTrust.Text)
             F.BtnSave.PerformClick()
             ClickLink(F.BtnSelectMirrorTrust)

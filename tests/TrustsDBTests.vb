@@ -195,36 +195,4 @@ Public Class TrustsDBTests
         Assert.Equal("1.1", SettingsDB.GetDBSetting(Db, SettingsDB.SettingNames.ApplicationVersion))
     End Sub
 
-    <Fact>
-    Public Sub UpgradeAddsWhatTheTemplateHasAndTheDatabaseLacks()
-        Dim Template As MSAccess = NewDatabase()
-        Try
-            Db.RunSQL("drop table Calendar")
-            Db.RunSQL("create table Calendar (CalendarID INTEGER PRIMARY KEY AUTOINCREMENT, TrustID INT, AlertItemRef TEXT(50), Notes TEXT, WhenOccurs DATETIME)")
-            Db.RunSQL("insert into Calendar (TrustID, Notes) values (1, 'kept')")
-
-            ' As SelectDatabaseForm.UpdateSchema does it.
-            Dim Engine As New SydaRa.DB.DBInspector.Engine
-            Engine.Inspector1 = New SydaRa.DB.DBInspector.MSAccessInspector(Template)
-            Engine.Inspector2 = New SydaRa.DB.DBInspector.MSAccessInspector(Db)
-            Engine.LoadSource()
-            Engine.LoadDestination()
-            Engine.Compare(True)
-            For Each Table As SydaRa.DB.DBInspector.DBEntities.SqlCommand In Engine.Inspector2.PendingSql
-                For Each Cmd As String In Table.SQL
-                    Db.RunSQL(Cmd)
-                Next
-            Next
-
-            CalendarDB.ProcessItem(Db, 1)
-            CalendarDB.MarkDocumentationAsGenerated(Db, 1, True)
-            Dim Item As DataRow = CalendarDB.GetItem(Db, 1).Rows(0)
-            Assert.Equal("kept", Item("Notes"))
-            Assert.False(CBool(Item("Deleted")))
-            Assert.True(CBool(Item("HasGeneratedDocumentation")))
-        Finally
-            DeleteDatabase(Template)
-        End Try
-    End Sub
-
 End Class

@@ -290,7 +290,7 @@ Partial Public Class ConsoleForm2
         End Try
     End Sub
 
-    Private Sub OnDeleteNotification(ByVal TrustID As Integer, ByVal CalendarID As Integer) Handles CtlTrustQuickStart.DeleteNotification, CtlCalendar.DeleteNotification
+    Private Sub OnDeleteNotification(ByVal TrustID As Integer, ByVal CalendarID As Integer) Handles CtlTrustQuickStart.DeleteNotification
         Try
             Database.OpenConnection()
             CalendarDB.DeleteItem(Database, CalendarID)
@@ -720,7 +720,7 @@ Partial Public Class ConsoleForm2
     ''' Yes runs the wizard, which marks documentation as generated but does not process the item.
     ''' No processes the item without documentation. Cancel leaves the item unchanged.
     ''' </summary>
-    Private Sub CtlTrustQuickStart_ProcessCalendarItem(ByVal TrustID As Integer, ByVal CalendarID As Integer) Handles CtlTrustQuickStart.ProcessCalendarItem, CtlCalendar.ProcessCalendarItem
+    Private Sub CtlTrustQuickStart_ProcessCalendarItem(ByVal TrustID As Integer, ByVal CalendarID As Integer) Handles CtlTrustQuickStart.ProcessCalendarItem
         Dim CalItem As DataRow = Nothing
         Try
             Database.OpenConnection()

@@ -36,7 +36,11 @@ Public Class DataGridTimePickerColumn
     Protected Overloads Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
         If [readOnly] OrElse Me.ReadOnly OrElse Not cellIsVisible Then Exit Sub
         Dim Value As Object = ValueAt(source, rowNum)
-        Picker.Value = If(IsDBNull(Value), Date.Today, CDate(Value))
+        If IsDBNull(Value) Then
+            Picker.Value = Date.Today
+        Else
+            Picker.Value = CDate(Value)
+        End If
         Picker.Bounds = bounds
         EditingRow = rowNum
         Picker.Visible = True

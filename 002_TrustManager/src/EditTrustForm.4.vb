@@ -605,10 +605,6 @@ Partial Public Class EditTrustForm
         Using F As New SearchTrustForm
             F.ShowDialog()
             If Not F.TrustWasSelected Then Exit Sub
-            If F.SelectedTrustID = TrustID Then
-                MessageBox.ShowMessage("Please select the Trust that belongs to this client's partner", MessageBox.Buttons.Yes, Nothing)
-                Exit Sub
-            End If
             PartnerTrustID = F.SelectedTrustID
         End Using
         BindPartnerTrust()

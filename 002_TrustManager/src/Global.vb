@@ -684,7 +684,7 @@ Module [Global]
             Exit Sub
         End If
 
-        ' The path is already lower case, so the replace catches any ".BBD" too.
+        ' The path is lower-cased first, so the replace catches any ".BBD" too.
         ' "c:\data\trusts.bbd" gives "c:\data\trusts.bbw".
         Dim strDBLogPath As String = strDBPath.ToLower.Replace(".bbd", ".bbw")
         Database = New SydaRa.DB.MSAccess( _
@@ -906,8 +906,8 @@ Module [Global]
     End Function
 
     Private Sub FileTrace_LogFull() Handles FileTrace.LogFull
-        ' In debug mode a full log is cleared silently. Otherwise the user is offered the upload
-        ' form.
+        ' When the user has asked not to be told (PromptWhenLogFull False) a full log is cleared
+        ' silently. Otherwise the user is offered the upload form.
         If Not ToBoolean(LocalSettings.GetSetting(LocalSettingType.PromptWhenLogFull, "True")) Then
             Try
                 FileTrace.ClearLog()
@@ -924,7 +924,7 @@ Module [Global]
                 )
                 TraceForm.ShowDialog()
 
-                ' Choosing never to be notified turns on debug mode, so later full logs are
+                ' Choosing never to be notified turns PromptWhenLogFull off, so later full logs are
                 ' cleared silently.
                 LocalSettings.SetSetting(LocalSettingType.PromptWhenLogFull, (Not TraceForm.NeverNotifyErrorLog).ToString)
             Catch ex As Exception

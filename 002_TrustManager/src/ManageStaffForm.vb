@@ -53,11 +53,19 @@ Public Class ManageStaffForm
     ''' </summary>
     Private Sub BindPerson()
         Dim Row As DataRow = SelectedRow()
-        TxtFirstName.Text = If(Row Is Nothing, "", ToText(Row("FirstName")))
-        TxtMiddleName.Text = If(Row Is Nothing, "", ToText(Row("MiddleName")))
-        TxtLastName.Text = If(Row Is Nothing, "", ToText(Row("LastName")))
-        TxtPhone.Text = If(Row Is Nothing, "", ToText(Row("PhoneDay")))
-        LblEdit.Text = If(Row Is Nothing, "New staff member", "Edit " & PersonDB.ParsePersonFullName(Row))
+        If Row Is Nothing Then
+            TxtFirstName.Text = ""
+            TxtMiddleName.Text = ""
+            TxtLastName.Text = ""
+            TxtPhone.Text = ""
+            LblEdit.Text = "New staff member"
+        Else
+            TxtFirstName.Text = ToText(Row("FirstName"))
+            TxtMiddleName.Text = ToText(Row("MiddleName"))
+            TxtLastName.Text = ToText(Row("LastName"))
+            TxtPhone.Text = ToText(Row("PhoneDay"))
+            LblEdit.Text = "Edit " & PersonDB.ParsePersonFullName(Row)
+        End If
         BtnDelete.Enabled = Row IsNot Nothing
     End Sub
 

@@ -17,7 +17,9 @@ Public Module Conversion
 
     Public Function ToDouble(ByVal Value As Object) As Double
         If IsEmpty(Value) Then Return 0
-        If TypeOf Value Is Boolean Then Return If(CBool(Value), 1, 0)
+        If TypeOf Value Is Boolean Then
+            If CBool(Value) Then Return 1 Else Return 0
+        End If
         If TypeOf Value Is IConvertible AndAlso Not TypeOf Value Is String Then
             Try
                 Return Convert.ToDouble(Value)

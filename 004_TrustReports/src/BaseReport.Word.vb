@@ -21,7 +21,8 @@ Partial Public MustInherit Class BaseReport
     ''' with no rows at all is left out.
     ''' </summary>
     Protected Sub AddTable(ByVal Table As DataTable, ByVal Headers As String(), ByVal Fields As String(), ByVal Alignments As WdParagraphAlignment(), ByVal NumberFormat As String, ByVal DateFormat As String)
-        Dim FirstRow As Integer = If(Headers Is Nothing, 1, 2)
+        Dim FirstRow As Integer = 1
+        If Headers IsNot Nothing Then FirstRow = 2
         If Table.Rows.Count + FirstRow - 1 = 0 Then Exit Sub
         Dim T As Microsoft.Office.Interop.Word.Table = Document.Tables.Add(Document.Paragraphs.Add().Range, Table.Rows.Count + FirstRow - 1, Fields.Length)
         For C As Integer = 0 To Fields.Length - 1

@@ -7,8 +7,10 @@ Imports SydaRa.DB
 Public Class CalendarDB
 
     Public Shared Sub AddItem(ByVal Database As MSAccess, ByVal TrustID As Integer, ByVal AlertItemRef As String, ByVal PersonID As Integer, ByVal Notes As String, ByVal WhenOccurs As Date, ByVal Deleted As Boolean)
+        Dim Person As Object = DBNull.Value
+        If PersonID <> 0 Then Person = PersonID
         NewCommand(Database, "insert into Calendar (TrustID, AlertItemRef, PersonID, Notes, WhenOccurs, Deleted) values (?,?,?,?,?,?)", _
-            TrustID, AlertItemRef, If(PersonID = 0, DBNull.Value, CObj(PersonID)), Notes, WhenOccurs, Deleted).ExecuteNonQuery()
+            TrustID, AlertItemRef, Person, Notes, WhenOccurs, Deleted).ExecuteNonQuery()
     End Sub
 
     ''' <summary>Moves an item to another date.</summary>

@@ -279,13 +279,13 @@ Public Class TrustDB
     End Function
 
     ''' <summary>
-    ''' Returns the earliest non-deleted, unprocessed calendar entry, including entries already past. In
+    ''' Returns the earliest non-deleted calendar entry, including entries already past. In
     ''' Access, TOP 1 returns every row tied on the earliest WhenOccurs.
     ''' </summary>
     Public Shared Function GetNextNotification(ByVal Database As SydaRa.DB.MSAccess) As DataTable
         Dim SQL As String
         SQL = "select top 1 * from Calendar "
-        SQL += "where Deleted=False and WhenProcessed is null "
+        SQL += "where Deleted=False "
         SQL += "order by WhenOccurs asc "
         Return Database.GetDT(SQL, False)
 

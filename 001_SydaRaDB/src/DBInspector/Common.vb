@@ -340,11 +340,6 @@ Namespace DBInspector.DBEntities
         End Sub
 
 
-        ''' <summary>
-        ''' The owner is prefixed only when PrefixOwner is set and Owner is not empty, and the owner
-        ''' is always bracketed. With Owner "dbo" and name "Orders", (True, True) gives
-        ''' "[dbo].[Orders]" and (False, True) gives "[dbo].Orders".
-        ''' </summary>
         ''' <summary>The same as Name, so a table can be written T(IncludeSquareBrackets, PrefixOwner).</summary>
         Default Public ReadOnly Property Item(ByVal IncludeSquareBrackets As Boolean, ByVal PrefixOwner As Boolean) As String
             Get
@@ -352,6 +347,11 @@ Namespace DBInspector.DBEntities
             End Get
         End Property
 
+        ''' <summary>
+        ''' The owner is prefixed only when PrefixOwner is set and Owner is not empty, and the owner
+        ''' is always bracketed. With Owner "dbo" and name "Orders", (True, True) gives
+        ''' "[dbo].[Orders]" and (False, True) gives "[dbo].Orders".
+        ''' </summary>
         Public Property Name(Optional ByVal IncludeSquareBrackets As Boolean = False, Optional ByVal PrefixOwner As Boolean = False) As String
             Get
                 Dim N As String = _Name

@@ -31,7 +31,8 @@ Namespace ClientView
 
         Protected Overrides Function GetData(ByRef DB As SydaRa.DB.MSAccess, ByVal Args() As Object) As System.Data.DataTable
             ' Args needs at least two elements: Args(0) is the search text, trimmed here, and
-            ' Args(1) says whether addresses are searched too.
+            ' Args(1) says whether addresses are searched too. PersonDB searches names only, so
+            ' that flag is read but changes nothing.
             Dim SearchText As String = Trim(ToText(Args(0)))
             Dim SearchAddress As Boolean = ToBoolean(Args(1))
             Dim DT As DataTable = TrustsDB.PersonDB.SearchPersonDT([Global].Database, SearchText, False)

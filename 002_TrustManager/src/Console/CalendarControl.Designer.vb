@@ -17,10 +17,6 @@ Partial Class CalendarControl
     Friend WithEvents CMTask As System.Windows.Forms.ContextMenu
     Friend WithEvents MIOpen As System.Windows.Forms.MenuItem
     Friend WithEvents MIGenerate As System.Windows.Forms.MenuItem
-    Friend WithEvents MIProcess As System.Windows.Forms.MenuItem
-    Friend WithEvents MIMove As System.Windows.Forms.MenuItem
-    Friend WithEvents MIBreak1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MIDelete As System.Windows.Forms.MenuItem
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -32,10 +28,6 @@ Partial Class CalendarControl
         Me.CMTask = New System.Windows.Forms.ContextMenu()
         Me.MIOpen = New System.Windows.Forms.MenuItem()
         Me.MIGenerate = New System.Windows.Forms.MenuItem()
-        Me.MIProcess = New System.Windows.Forms.MenuItem()
-        Me.MIMove = New System.Windows.Forms.MenuItem()
-        Me.MIBreak1 = New System.Windows.Forms.MenuItem()
-        Me.MIDelete = New System.Windows.Forms.MenuItem()
         Me.SuspendLayout()
         '
         'LblTitle
@@ -52,7 +44,7 @@ Partial Class CalendarControl
         '
         'CMTask
         '
-        Me.CMTask.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MIOpen, Me.MIGenerate, Me.MIProcess, Me.MIMove, Me.MIBreak1, Me.MIDelete})
+        Me.CMTask.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MIOpen, Me.MIGenerate})
         '
         'MIOpen
         '
@@ -64,26 +56,6 @@ Partial Class CalendarControl
         '
         Me.MIGenerate.Index = 1
         Me.MIGenerate.Text = "&Generate Documentation"
-        '
-        'MIProcess
-        '
-        Me.MIProcess.Index = 2
-        Me.MIProcess.Text = "Mark as &Processed"
-        '
-        'MIMove
-        '
-        Me.MIMove.Index = 3
-        Me.MIMove.Text = "&Move to..."
-        '
-        'MIBreak1
-        '
-        Me.MIBreak1.Index = 4
-        Me.MIBreak1.Text = "-"
-        '
-        'MIDelete
-        '
-        Me.MIDelete.Index = 5
-        Me.MIDelete.Text = "&Delete Task"
         '
         'CalendarControl
         '

@@ -5,13 +5,15 @@ Imports System.Globalization
 ''' The console's calendar of tasks. LoadDates lays out one CalendarItemControl per day of a range,
 ''' a week to a row, and lists in each day the tasks still to do as Notification TreeItems whose
 ''' Tag is the CalendarID. A task is dragged by its icon to another day; clicking it opens it, and
-''' its menu also generates documentation for it, marks it processed, moves it or deletes it.
+''' its menu also generates documentation for it.
 ''' </summary>
 Public Class CalendarControl
 
     Public Event RunDocumentWizard(ByVal TrustID As Integer, ByVal AlertType As String, ByVal CalendarItemID As Integer)
-    Public Event ProcessCalendarItem(ByVal TrustID As Integer, ByVal CalendarID As Integer)
-    Public Event DeleteNotification(ByVal TrustID As Integer, ByVal CalendarID As Integer)
+
+    Private Delegate Sub MoveTaskDelegate(ByVal CalendarID As Integer, ByVal Day As Date)
+    Private Delegate Sub RefreshDayDelegate(ByVal Day As Date, ByVal Focus As Boolean)
+    Private Delegate Sub RefreshTasksDelegate(ByVal TrustID As Integer, ByVal Days() As Date)
 
     ''' <summary>
     ''' The Text of a day with no tasks. A day with tasks has their lines as its Text, which also
@@ -33,11 +35,11 @@ Public Class CalendarControl
     Private LastDate As Date
     Private IsLoaded As Boolean = False
     ''' <summary>The day controls by date, and the tree inside each that lists the day's tasks.</summary>
-    Private DayCells As New Dictionary(Of Date, CalendarItemControl)
-    Private DayTrees As New Dictionary(Of Date, SydaRaTree)
-    Private WeekdayLabels As New List(Of BaseLabel)
+    Private DayCells As New Hashtable
+    Private DayTrees As New Hashtable
+    Private WeekdayLabels As New ArrayList
     ''' <summary>Alert names by AlertItemRef, read again with each read of tasks.</summary>
-    Private AlertNames As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Private AlertNames As New Hashtable(StringComparer.OrdinalIgnoreCase)
     ''' <summary>The task whose menu is open.</summary>
     Private MenuTask As TreeItem
     ''' <summary>Set while a task's dialog is open, so the click that opened it cannot open it twice.</summary>
@@ -116,9 +118,9 @@ Public Class CalendarControl
     ''' </summary>
     Public Sub RefreshDay(ByVal Day As Date, ByVal Focus As Boolean)
         Day = Day.Date
-        If Not DayCells.ContainsKey(Day) Then
+        If Not DayCells.Contains(Day) Then
             If Focus Then LoadDates(Day, Day.AddMonths(1))
-            If Not DayCells.ContainsKey(Day) Then Exit Sub
+            If Not DayCells.Contains(Day) Then Exit Sub
         Else
             Try
                 BindDays(GetTasks(Day, Day), Day, Day)
@@ -127,7 +129,7 @@ Public Class CalendarControl
                 MessageBox.ShowMessage("Your calendar could not be refreshed for " & Day.ToString("d MMM yyyy"), MessageBox.Buttons.Yes, ex)
             End Try
         End If
-        If Focus Then ScrollControlIntoView(DayCells(Day))
+        If Focus Then ScrollControlIntoView(CType(DayCells(Day), CalendarItemControl))
     End Sub
 
     ''' <summary>Reads again the tasks of each day listed (Date values) that is shown.</summary>
@@ -175,27 +177,27 @@ Public Class CalendarControl
 
     ''' <summary>Lists the tasks of Tasks in the days shown from First to Last.</summary>
     Private Sub BindDays(ByVal Tasks As DataTable, ByVal First As Date, ByVal Last As Date)
-        Dim ByDay As New Dictionary(Of Date, List(Of DataRow))
+        Dim ByDay As New Hashtable
         For Each DR As DataRow In Tasks.Rows
             Dim D As Date = SydaRa.Conversion.ToDate(DR("WhenOccurs")).Date
-            If Not ByDay.ContainsKey(D) Then ByDay(D) = New List(Of DataRow)
-            ByDay(D).Add(DR)
+            If Not ByDay.Contains(D) Then ByDay(D) = New ArrayList
+            CType(ByDay(D), ArrayList).Add(DR)
         Next
         Dim Day As Date = First.Date
         While Day <= Last.Date
-            If DayCells.ContainsKey(Day) Then
-                If ByDay.ContainsKey(Day) Then
-                    BindDay(Day, ByDay(Day))
+            If DayCells.Contains(Day) Then
+                If ByDay.Contains(Day) Then
+                    BindDay(Day, CType(ByDay(Day), ArrayList))
                 Else
-                    BindDay(Day, New List(Of DataRow))
+                    BindDay(Day, New ArrayList)
                 End If
             End If
             Day = Day.AddDays(1)
         End While
     End Sub
 
-    Private Sub BindDay(ByVal Day As Date, ByVal Rows As List(Of DataRow))
-        Dim Tree As SydaRaTree = DayTrees(Day)
+    Private Sub BindDay(ByVal Day As Date, ByVal Rows As ArrayList)
+        Dim Tree As SydaRaTree = CType(DayTrees(Day), SydaRaTree)
         Dim Lines As New System.Text.StringBuilder
         ClearTree(Tree)
         For Each DR As DataRow In Rows
@@ -217,9 +219,9 @@ Public Class CalendarControl
             Lines.Append(Line.Replace(vbCrLf, ": "))
         Next
         If Rows.Count = 0 Then
-            DayCells(Day).Text = DEFAULT_TEXT
+            CType(DayCells(Day), CalendarItemControl).Text = DEFAULT_TEXT
         Else
-            DayCells(Day).Text = Lines.ToString
+            CType(DayCells(Day), CalendarItemControl).Text = Lines.ToString
         End If
     End Sub
 
@@ -250,7 +252,7 @@ Public Class CalendarControl
     Private Function TaskText(ByVal DR As DataRow) As String
         Dim Notes As String = SydaRa.Conversion.ToText(DR("Notes")).Replace(vbCr, " ").Replace(vbLf, " ").Trim
         Dim Ref As String = SydaRa.Conversion.ToText(DR("AlertItemRef"))
-        If Notes = "" AndAlso AlertNames.ContainsKey(Ref) Then Notes = AlertNames(Ref)
+        If Notes = "" AndAlso AlertNames.Contains(Ref) Then Notes = CStr(AlertNames(Ref))
         Dim WhenOccurs As Date = SydaRa.Conversion.ToDate(DR("WhenOccurs"))
         If WhenOccurs <> WhenOccurs.Date Then Notes = WhenOccurs.ToString("HH:mm") & " " & Notes
         Return Notes & vbCrLf & TrustDB.ParseTrustName(DR, "TrustName")
@@ -295,7 +297,7 @@ Public Class CalendarControl
     End Sub
 
     Private Sub ClearTree(ByVal Tree As SydaRaTree)
-        Dim Items As New List(Of Control)
+        Dim Items As New ArrayList
         For Each C As Control In Tree.Controls
             Items.Add(C)
         Next
@@ -317,13 +319,14 @@ Public Class CalendarControl
         Dim Offset As Point = AutoScrollPosition
         LblTitle.SetBounds(EDGE + Offset.X, EDGE + Offset.Y, 7 * (DayWidth + DAY_SPACING) - DAY_SPACING, 20)
         For I As Integer = 0 To 6
-            WeekdayLabels(I).Text = CultureInfo.CurrentCulture.DateTimeFormat.GetDayName(CType((FirstDay + I) Mod 7, DayOfWeek))
-            WeekdayLabels(I).SetBounds(EDGE + I * (DayWidth + DAY_SPACING) + Offset.X, HEADER_HEIGHT - 20 + Offset.Y, DayWidth, 18)
+            Dim L As BaseLabel = CType(WeekdayLabels(I), BaseLabel)
+            L.Text = CultureInfo.CurrentCulture.DateTimeFormat.GetDayName(CType((FirstDay + I) Mod 7, DayOfWeek))
+            L.SetBounds(EDGE + I * (DayWidth + DAY_SPACING) + Offset.X, HEADER_HEIGHT - 20 + Offset.Y, DayWidth, 18)
         Next
         If DayCells.Count = 0 Then Exit Sub
 
         Dim Top As Integer = HEADER_HEIGHT
-        Dim Week As New List(Of Date)
+        Dim Week As New ArrayList
         Dim D As Date = FirstDate
         While D <= LastDate
             Week.Add(D)
@@ -331,16 +334,17 @@ Public Class CalendarControl
                 Dim RowHeight As Integer = MIN_DAY_HEIGHT
                 For Each WD As Date In Week
                     Dim TasksHeight As Integer = 0
-                    For Each C As Control In DayTrees(WD).Controls
+                    For Each C As Control In CType(DayTrees(WD), SydaRaTree).Controls
                         TasksHeight += C.Height + SydaRaTree.ItemSpacing
                     Next
                     RowHeight = Math.Max(RowHeight, DATE_HEIGHT + TasksHeight + 6)
                 Next
                 For Each WD As Date In Week
-                    DayCells(WD).SetBounds(EDGE + Column(WD, FirstDay) * (DayWidth + DAY_SPACING) + Offset.X, Top + Offset.Y, DayWidth, RowHeight)
+                    CType(DayCells(WD), CalendarItemControl).SetBounds(EDGE + Column(WD, FirstDay) * (DayWidth + DAY_SPACING) + Offset.X, Top + Offset.Y, DayWidth, RowHeight)
                     ' The tree scrolls, and under Mono its anchored items do not follow its width.
-                    For Each Item As TreeItem In DayTrees(WD).Controls
-                        Item.Width = DayTrees(WD).ClientSize.Width - 5
+                    Dim Tree As SydaRaTree = CType(DayTrees(WD), SydaRaTree)
+                    For Each Item As TreeItem In Tree.Controls
+                        Item.Width = Tree.ClientSize.Width - 5
                         FitText(Item)
                     Next
                 Next
@@ -415,7 +419,7 @@ Public Class CalendarControl
             Dim CalendarID As Integer = SydaRa.Conversion.ToInteger(Item.Tag)
             Dim Day As Date = Cell.Today.Date
             ' The dragged item is still inside its DoDragDrop, so the move waits until that returns.
-            BeginInvoke(New MethodInvoker(Sub() MoveTask(CalendarID, Day)))
+            BeginInvoke(New MoveTaskDelegate(AddressOf MoveTask), New Object() {CalendarID, Day})
         Catch ex As Exception
             MessageBox.ShowMessage("Could not move item", MessageBox.Buttons.Yes, ex)
         End Try
@@ -425,7 +429,7 @@ Public Class CalendarControl
         Dim Cell As CalendarItemControl = DayOf(CType(sender, Control))
         If Cell Is Nothing Then Exit Sub
         Dim Day As Date = Cell.Today.Date
-        BeginInvoke(New MethodInvoker(Sub() RefreshDay(Day, False)))
+        BeginInvoke(New RefreshDayDelegate(AddressOf RefreshDay), New Object() {Day, False})
     End Sub
 
     Private Function DayOf(ByVal C As Control) As CalendarItemControl
@@ -464,12 +468,14 @@ Public Class CalendarControl
     ''' one of those replaced), then lets the trust list and the pending tasks window catch up.
     ''' </summary>
     Private Sub TasksChanged(ByVal TrustID As Integer, ByVal ParamArray Days() As Date)
-        BeginInvoke(New MethodInvoker(Sub()
-                                          For Each D As Date In Days
-                                              RefreshDay(D, False)
-                                          Next
-                                          RefreshTaskInformation(TrustID, True, False, True)
-                                      End Sub))
+        BeginInvoke(New RefreshTasksDelegate(AddressOf RefreshTasks), New Object() {TrustID, Days})
+    End Sub
+
+    Private Sub RefreshTasks(ByVal TrustID As Integer, ByVal Days() As Date)
+        For Each D As Date In Days
+            RefreshDay(D, False)
+        Next
+        RefreshTaskInformation(TrustID, True, False, True)
     End Sub
 
     ''' <summary>Moves the task to Day, keeping its time of day.</summary>
@@ -550,42 +556,6 @@ Public Class CalendarControl
         Catch ex As Exception
             MessageBox.ShowMessage("The Wizard encountered an error", MessageBox.Buttons.Yes, ex)
         End Try
-    End Sub
-
-    ''' <summary>
-    ''' The console processes the task, offering the document wizard first when it has no
-    ''' documentation, as it does from the trust list.
-    ''' </summary>
-    Private Sub MIProcess_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIProcess.Click
-        Dim CalendarID As Integer = MenuTaskID()
-        If CalendarID = 0 Then Exit Sub
-        Dim DR As DataRow = LoadTask(CalendarID)
-        If DR Is Nothing Then Exit Sub
-        Dim TrustID As Integer = SydaRa.Conversion.ToInteger(DR("TrustID"))
-        RaiseEvent ProcessCalendarItem(TrustID, CalendarID)
-        TasksChanged(TrustID, SydaRa.Conversion.ToDate(DR("WhenOccurs")))
-    End Sub
-
-    Private Sub MIMove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIMove.Click
-        Dim CalendarID As Integer = MenuTaskID()
-        If CalendarID = 0 Then Exit Sub
-        Dim DR As DataRow = LoadTask(CalendarID)
-        If DR Is Nothing Then Exit Sub
-        Dim NewDate As Date = MessageBox.ShowDate("Please select the date to move this item to", SydaRa.Conversion.ToDate(DR("WhenOccurs")))
-        ' ShowDate gives Nothing when cancelled.
-        If NewDate = Nothing Then Exit Sub
-        MoveTask(CalendarID, NewDate)
-    End Sub
-
-    Private Sub MIDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIDelete.Click
-        Dim CalendarID As Integer = MenuTaskID()
-        If CalendarID = 0 Then Exit Sub
-        Dim DR As DataRow = LoadTask(CalendarID)
-        If DR Is Nothing Then Exit Sub
-        If MessageBox.ShowMessage("Are you sure you want to delete this task?", MessageBox.Buttons.YesNo, Nothing) <> MessageBox.MsgResult.Yes Then Exit Sub
-        Dim TrustID As Integer = SydaRa.Conversion.ToInteger(DR("TrustID"))
-        RaiseEvent DeleteNotification(TrustID, CalendarID)
-        TasksChanged(TrustID, SydaRa.Conversion.ToDate(DR("WhenOccurs")))
     End Sub
 
 #End Region

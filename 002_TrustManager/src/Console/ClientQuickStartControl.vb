@@ -12,7 +12,6 @@ Public Class ClientQuickStartControl
     Public Event EditPerson(ByVal PersonID As Integer)
 
     Private WithEvents LblHeading As BaseLabel
-    Private WithEvents BtnActions As BaseLinkLabel
     Private WithEvents LblStatus As BaseLabel
     Private WithEvents LVClients As BaseListView
     Private WithEvents CMClient As ContextMenu
@@ -22,6 +21,8 @@ Public Class ClientQuickStartControl
     Private CurrentSearchType As SearchClientControl.ClientSearchType
     Private CurrentArgs() As Object
     Private CurrentTitle As String = ""
+    ''' <summary>The client whose menu is open.</summary>
+    Private MenuPersonID As Integer
 
     Public Sub New()
         MyBase.New()
@@ -30,7 +31,6 @@ Public Class ClientQuickStartControl
 
     Private Sub InitializeComponent()
         LblHeading = New BaseLabel
-        BtnActions = New BaseLinkLabel
         LblStatus = New BaseLabel
         LVClients = New BaseListView
         CMClient = New ContextMenu
@@ -41,14 +41,6 @@ Public Class ClientQuickStartControl
         LblHeading.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         LblHeading.Location = New Point(8, 8)
         LblHeading.Size = New Size(360, 32)
-
-        ' Drops the same menu as a right-click, for users who don't think to right-click.
-        BtnActions.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        BtnActions.TextAlign = ContentAlignment.TopRight
-        BtnActions.Location = New Point(368, 24)
-        BtnActions.Size = New Size(200, 16)
-        BtnActions.Text = "Actions for the selected client"
-        BtnActions.Enabled = False
 
         LblStatus.LabelStyle = Skin.LabelStyle.Styles.INFO
         LblStatus.BorderStyle = BorderStyle.None
@@ -65,7 +57,7 @@ Public Class ClientQuickStartControl
         LVClients.HideSelection = False
         LVClients.ContextMenu = CMClient
 
-        Me.Controls.AddRange(New Control() {LblHeading, BtnActions, LblStatus, LVClients})
+        Me.Controls.AddRange(New Control() {LblHeading, LblStatus, LVClients})
         Me.Size = New Size(576, 516)
         Me.ResumeLayout(False)
     End Sub
@@ -140,7 +132,6 @@ Public Class ClientQuickStartControl
         Else
             LblStatus.Text = "There are no clients yet. Click 'Create a new client or trustee' to add one."
         End If
-        BtnActions.Enabled = SelectedPersonID() > 0
     End Sub
 
     ''' <summary>The selected client's PersonID, or 0.</summary>
@@ -148,14 +139,6 @@ Public Class ClientQuickStartControl
         If LVClients.SelectedItems.Count = 0 Then Return 0
         Return SydaRa.Conversion.ToInteger(LVClients.SelectedItems(0).Tag)
     End Function
-
-    Private Sub LVClients_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVClients.SelectedIndexChanged
-        BtnActions.Enabled = SelectedPersonID() > 0
-    End Sub
-
-    Private Sub BtnActions_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles BtnActions.LinkClicked
-        CMClient.Show(BtnActions, New Point(0, BtnActions.Height))
-    End Sub
 
     Private Sub LVClients_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVClients.DoubleClick
         If SelectedPersonID() > 0 Then RaiseEvent EditPerson(SelectedPersonID())
@@ -183,13 +166,14 @@ Public Class ClientQuickStartControl
     Private Sub CMClient_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles CMClient.Popup
         CMClient.MenuItems.Clear()
         Dim PersonID As Integer = SelectedPersonID()
+        MenuPersonID = PersonID
         If PersonID <= 0 Then
-            CMClient.MenuItems.Add(New MenuItem("Select a client first") With {.Enabled = False})
+            CMClient.MenuItems.Add("Select a client first").Enabled = False
             Exit Sub
         End If
 
-        CMClient.MenuItems.Add(New MenuItem("Open client...", Sub(s, a) RaiseEvent EditPerson(PersonID)))
-        CMClient.MenuItems.Add(New MenuItem("Create a new trust for this client...", Sub(s, a) RaiseEvent EditTrust(0, PersonID)))
+        CMClient.MenuItems.Add(New MenuItem("Open client...", AddressOf MIOpenClient_Click))
+        CMClient.MenuItems.Add(New MenuItem("Create a new trust for this client...", AddressOf MICreateTrust_Click))
         CMClient.MenuItems.Add(New MenuItem("-"))
 
         Dim DT As DataTable = Nothing
@@ -207,22 +191,37 @@ Public Class ClientQuickStartControl
         ' on its item, as on the client form.
         Dim DV As New DataView(DT)
         DV.Sort = "TrustID, Relationship"
-        Dim Items As New Dictionary(Of Integer, MenuItem)
+        Dim Items As New Hashtable
         For Each DRV As DataRowView In DV
             Dim TrustID As Integer = SydaRa.Conversion.ToInteger(DRV("TrustID"))
             Dim Role As String = SydaRa.Conversion.ToText(DRV("Relationship"))
-            If Items.ContainsKey(TrustID) Then
-                Items(TrustID).Text = Items(TrustID).Text.TrimEnd(")"c) & ", " & Role & ")"
+            If Items.Contains(TrustID) Then
+                Dim MI As MenuItem = CType(Items(TrustID), MenuItem)
+                MI.Text = MI.Text.TrimEnd(")"c) & ", " & Role & ")"
             Else
                 Dim Name As String = TrustsDB.TrustDB.ParseTrustName(DRV.Row, "Name").Replace("&", "&&")
-                Dim MI As New MenuItem("Open trust " & Name & " (" & Role & ")", Sub(s, a) RaiseEvent EditTrust(TrustID, PersonID))
+                Dim MI As New MenuItem("Open trust " & Name & " (" & Role & ")", AddressOf MIOpenTrust_Click)
+                ' The item's trust, which its click opens.
+                MI.Tag = TrustID
                 Items.Add(TrustID, MI)
                 CMClient.MenuItems.Add(MI)
             End If
         Next
         If Items.Count = 0 Then
-            CMClient.MenuItems.Add(New MenuItem("This client has no trusts") With {.Enabled = False})
+            CMClient.MenuItems.Add("This client has no trusts").Enabled = False
         End If
+    End Sub
+
+    Private Sub MIOpenClient_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseEvent EditPerson(MenuPersonID)
+    End Sub
+
+    Private Sub MICreateTrust_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseEvent EditTrust(0, MenuPersonID)
+    End Sub
+
+    Private Sub MIOpenTrust_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseEvent EditTrust(SydaRa.Conversion.ToInteger(CType(sender, MenuItem).Tag), MenuPersonID)
     End Sub
 
     ''' <summary>Fills the console's panel (its client area, inside the border) once placed in it.</summary>

@@ -20,7 +20,6 @@ Public Class TrustQuickStartControl
 
     Friend LblHeading As BaseLabel
     Friend LblStatus As BaseLabel
-    Friend WithEvents BtnActions As BaseLinkLabel
     Friend WithEvents LstTrusts As BaseListView
     Friend WithEvents CMTrust As ContextMenu
     Friend WithEvents MIOpen As MenuItem
@@ -56,12 +55,6 @@ Public Class TrustQuickStartControl
         LblHeading.Underline = True
         LblHeading.SetBounds(8, 8, 360, 32)
         LblHeading.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-        BtnActions = New BaseLinkLabel
-        BtnActions.Text = "Actions for the selected trust"
-        BtnActions.TextAlign = ContentAlignment.TopRight
-        BtnActions.SetBounds(376, 24, 200, 16)
-        BtnActions.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        BtnActions.Enabled = False
         LblStatus = New BaseLabel
         LblStatus.SetBounds(8, 44, 568, 16)
         LblStatus.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
@@ -93,7 +86,7 @@ Public Class TrustQuickStartControl
         LstTrusts.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         LstTrusts.TabIndex = 0
 
-        Me.Controls.AddRange(New Control() {LstTrusts, LblHeading, BtnActions, LblStatus})
+        Me.Controls.AddRange(New Control() {LstTrusts, LblHeading, LblStatus})
     End Sub
 
     ''' <summary>Fills the console's panel (its client area, inside the border) once placed in it.</summary>
@@ -197,10 +190,11 @@ Public Class TrustQuickStartControl
             LblStatus.Text = "No trusts match your search."
         ElseIf N = 0 Then
             LblStatus.Text = "There are no trusts yet. Click 'Create a New Trust' to add one."
+        ElseIf N = 1 Then
+            LblStatus.Text = "1 trust. Double-click a trust to open it; right-click it for more."
         Else
-            LblStatus.Text = N & If(N = 1, " trust", " trusts") & ". Double-click a trust to open it; right-click it for more."
+            LblStatus.Text = N & " trusts. Double-click a trust to open it; right-click it for more."
         End If
-        BtnActions.Enabled = SelectedTrust() IsNot Nothing
     End Sub
 
 #End Region
@@ -239,14 +233,6 @@ Public Class TrustQuickStartControl
         End If
     End Sub
 
-    Private Sub LstTrusts_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstTrusts.SelectedIndexChanged
-        BtnActions.Enabled = SelectedTrust() IsNot Nothing
-    End Sub
-
-    Private Sub BtnActions_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles BtnActions.LinkClicked
-        If SelectedTrust() Is Nothing Then Exit Sub
-        CMTrust.Show(BtnActions, New Point(0, BtnActions.Height))
-    End Sub
 
     ''' <summary>Trust items need a selected trust; task items need its next task.</summary>
     Private Sub CMTrust_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles CMTrust.Popup

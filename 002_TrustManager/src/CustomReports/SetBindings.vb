@@ -149,7 +149,8 @@ Public Class SetBindings
         Me.LstBookmarks.ColumnTypes(0) = SydaRa.Forms.Controls.ListView.ColumnType.Nominal
 
         Try
-            ' The "All Bindings" list uses the General type, while the General tab uses OtherInfo.
+            ' The "All Bindings" list uses type None, which lists every binding, while the General
+            ' tab uses the General type.
             Me.LstAllBindings.BindData(TrustReports.CustomReports.DatabaseParser.BindingTypes.None)
             Me.LstTrust.BindData(DatabaseParser.BindingTypes.Trust)
             Me.LstClient1.BindData(DatabaseParser.BindingTypes.Client1)

@@ -102,7 +102,11 @@ Namespace Reporting
             End If
             LblStep.Text = "Step " & (Index + 1) & " of " & All.Count & ": " & Title
             BtnBack.Enabled = Index > 0
-            BtnNext.Text = If(Index = All.Count - 1, "Generate", "Next >")
+            If Index = All.Count - 1 Then
+                BtnNext.Text = "Generate"
+            Else
+                BtnNext.Text = "Next >"
+            End If
             BtnNext.Enabled = CurrentStep.CanProceed
         End Sub
 
@@ -192,7 +196,8 @@ Namespace Reporting
                 End If
             Next
             If Report Is Nothing Then
-                MessageBox.ShowMessage("The document '" & If(ReportName <> "", ReportName, If(ReportType Is Nothing, "", ReportType.Name)) & "' could not be found", MessageBox.Buttons.Yes, Nothing)
+                If ReportName = "" AndAlso ReportType IsNot Nothing Then ReportName = ReportType.Name
+                MessageBox.ShowMessage("The document '" & ReportName & "' could not be found", MessageBox.Buttons.Yes, Nothing)
                 Me.Close()
                 Exit Sub
             End If

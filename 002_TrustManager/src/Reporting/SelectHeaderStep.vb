@@ -51,7 +51,11 @@ Namespace Reporting
         Public Sub ApplyHeaders()
             For Each C As SelectHeaderImageControl In PnlHeaders.Controls
                 Dim File As IO.FileInfo = TryCast(C.DrpFiles.SelectedItem, IO.FileInfo)
-                CType(C.Tag, BaseReport).HeaderImagePath = If(File IsNot Nothing AndAlso File.Exists, File.FullName, "")
+                If File IsNot Nothing AndAlso File.Exists Then
+                    CType(C.Tag, BaseReport).HeaderImagePath = File.FullName
+                Else
+                    CType(C.Tag, BaseReport).HeaderImagePath = ""
+                End If
             Next
         End Sub
     End Class

@@ -48,7 +48,11 @@ Namespace Reporting
                 R.IsSelected = R.AppliesToAlertType(AlertType)
                 Dim Item As New ListViewItem(R.LongName)
                 Item.Tag = R
-                Item.SubItems.Add(If(R.DocumentGroupName = "", "Precedents", R.DocumentGroupName))
+                If R.DocumentGroupName = "" Then
+                    Item.SubItems.Add("Precedents")
+                Else
+                    Item.SubItems.Add(R.DocumentGroupName)
+                End If
                 Item.SubItems.Add(R.Description)
                 Item.Checked = R.IsSelected
                 LstReports.Items.Add(Item)

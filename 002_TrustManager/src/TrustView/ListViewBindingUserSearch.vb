@@ -32,8 +32,7 @@ Namespace TrustView
 
         ''' <summary>
         ''' Args holds the trust number, the name to search for and the exact-match flag, in that
-        ''' order. With fewer than three elements this throws. PersonDB has no exact-match search,
-        ''' so the flag changes nothing.
+        ''' order. With fewer than three elements this throws.
         ''' </summary>
         Protected Overrides Function GetData(ByRef DB As SydaRa.DB.MSAccess, ByVal Args() As Object) As System.Data.DataTable
 
@@ -58,7 +57,7 @@ Namespace TrustView
 
                 ' The trust is either a primary or secondary trust '
 
-                PersonID = PersonDB.SearchPersonStr(Database, SearchFor, False)
+                PersonID = PersonDB.SearchPersonStr(Database, SearchFor, Exactly, True)
 
             End If
 
@@ -70,7 +69,7 @@ Namespace TrustView
 
                 ' Now we have all the ID's, lets search. The trust number is the TrustID.
 
-                Dim DT As System.Data.DataTable = TrustDB.SearchTrusts(Database, False, "", PersonID)
+                Dim DT As System.Data.DataTable = TrustDB.SearchTrusts(Database, Exactly, "", PersonID)
                 If TrustNumber <> "" Then DT.DefaultView.RowFilter = "TrustID=" & CStr(ToInteger(TrustNumber))
                 Return DT
 

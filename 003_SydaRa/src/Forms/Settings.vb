@@ -7,7 +7,7 @@ Namespace Forms
     ''' </summary>
     Public Class Settings
         Private _PathToSettingsFile As String = ""
-        Private Values As Dictionary(Of String, String)
+        Private Values As Hashtable
 
         Public Property PathToSettingsFile() As String
             Get
@@ -20,8 +20,7 @@ Namespace Forms
         End Property
 
         Public Function GetSetting(ByVal Key As [Enum], Optional ByVal DefaultValue As String = "") As String
-            Dim Value As String = Nothing
-            If Load().TryGetValue(Key.ToString(), Value) Then Return Value
+            If Load().Contains(Key.ToString()) Then Return CStr(Values(Key.ToString()))
             Return DefaultValue
         End Function
 
@@ -30,9 +29,9 @@ Namespace Forms
             Save()
         End Sub
 
-        Private Function Load() As Dictionary(Of String, String)
+        Private Function Load() As Hashtable
             If Values IsNot Nothing Then Return Values
-            Values = New Dictionary(Of String, String)
+            Values = New Hashtable
             If _PathToSettingsFile = "" Then Return Values
             If Not System.IO.File.Exists(_PathToSettingsFile) Then
                 Save()
@@ -50,10 +49,10 @@ Namespace Forms
             If _PathToSettingsFile = "" Then Exit Sub
             Dim Doc As New XmlDocument
             Dim Root As XmlElement = Doc.AppendChild(Doc.CreateElement("settings"))
-            For Each Pair As KeyValuePair(Of String, String) In Values
+            For Each Pair As DictionaryEntry In Values
                 Dim Setting As XmlElement = Root.AppendChild(Doc.CreateElement("setting"))
-                Setting.SetAttribute("name", Pair.Key)
-                Setting.InnerText = Pair.Value
+                Setting.SetAttribute("name", CStr(Pair.Key))
+                Setting.InnerText = CStr(Pair.Value)
             Next
             Doc.Save(_PathToSettingsFile)
         End Sub

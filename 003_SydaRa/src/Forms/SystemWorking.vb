@@ -50,7 +50,8 @@ Namespace Forms
             Dim Top As Integer = (Height - Diameter) \ 2
             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
             For i As Integer = 0 To DotCount - 1
-                Dim DotBrush As Brush = If(i = LitDot, SystemBrushes.Highlight, SystemBrushes.ControlDark)
+                Dim DotBrush As Brush = SystemBrushes.ControlDark
+                If i = LitDot Then DotBrush = SystemBrushes.Highlight
                 e.Graphics.FillEllipse(DotBrush, 4 + i * (Diameter + 4), Top, Diameter, Diameter)
             Next
             If _Description <> "" Then

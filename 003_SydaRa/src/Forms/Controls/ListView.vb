@@ -29,16 +29,15 @@ Namespace Forms.Controls
             dbtString
         End Enum
 
-        Private ReadOnly Types As New Dictionary(Of Integer, ColumnType)
-        Private ReadOnly Sorts As New Dictionary(Of Integer, SortOrder)
+        Private ReadOnly Types As New Hashtable
+        Private ReadOnly Sorts As New Hashtable
         Private SortColumn As Integer = -1
 
         ''' <summary>The type of column Index. Text unless set.</summary>
         Public Property ColumnTypes(ByVal Index As Integer) As ColumnType
             Get
-                Dim Value As ColumnType = ColumnType.Text
-                Types.TryGetValue(Index, Value)
-                Return Value
+                If Types.Contains(Index) Then Return CType(Types(Index), ColumnType)
+                Return ColumnType.Text
             End Get
             Set(ByVal Value As ColumnType)
                 Types(Index) = Value
@@ -48,8 +47,7 @@ Namespace Forms.Controls
         ''' <summary>The order column Index sorts in. Ascending unless set; None does not sort.</summary>
         Public Property ColumnSorts(ByVal Index As Integer) As SortOrder
             Get
-                Dim Value As SortOrder
-                If Sorts.TryGetValue(Index, Value) Then Return Value
+                If Sorts.Contains(Index) Then Return CType(Sorts(Index), SortOrder)
                 Return SortOrder.Ascending
             End Get
             Set(ByVal Value As SortOrder)
@@ -72,7 +70,11 @@ Namespace Forms.Controls
             MyBase.OnColumnClick(e)
             Dim Order As SortOrder = ColumnSorts(e.Column)
             If e.Column = SortColumn OrElse Order = SortOrder.None Then
-                ColumnSorts(e.Column) = If(Order = SortOrder.Ascending, SortOrder.Descending, SortOrder.Ascending)
+                If Order = SortOrder.Ascending Then
+                    ColumnSorts(e.Column) = SortOrder.Descending
+                Else
+                    ColumnSorts(e.Column) = SortOrder.Ascending
+                End If
             End If
             Sort(e.Column)
         End Sub
