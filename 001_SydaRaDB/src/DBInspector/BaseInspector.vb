@@ -242,6 +242,7 @@ Namespace DBInspector
 			Try
 				'Reset the sql
 				Me.PendingSql.Clear()
+				Me.DatabaseToCopyInto.PendingSql.Clear()
 
 				'See which tables are missing in the current db
 				Trace.WriteLine("Comparing tables", "info")
@@ -708,6 +709,13 @@ EndOfIfStatement:
 				Else
 					Trace.WriteLine("Loading schema for " & DB.DBConn.ConnectionString, "info")
 				End If
+
+				Me.PrimaryKeys.Clear()
+				Me.Indexes.Clear()
+				Me.Views.Clear()
+				Me.StoredProcedures.Clear()
+				Me.Functions.Clear()
+				Me.Triggers.Clear()
 
 				Try
 					Me.LoadPrimaryKeys(Me.DB)
