@@ -92,8 +92,10 @@ Namespace DBInspector.DBEntities
         Public Property DefaultConstraintName(Optional ByVal IncludeSquareBrackets As Boolean = False) As String
             Get
                 Dim Name As String = _DefaultConstraintName
-                If Not Name.StartsWith("[") Then Name = "[" & Name
-                If Not Name.EndsWith("]") Then Name &= "]"
+                If IncludeSquareBrackets AndAlso Not Name = "" Then
+                    If Not Name.StartsWith("[") Then Name = "[" & Name
+                    If Not Name.EndsWith("]") Then Name &= "]"
+                End If
 
                 Return Name
             End Get
