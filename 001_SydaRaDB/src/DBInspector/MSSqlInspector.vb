@@ -10,7 +10,7 @@ Namespace DBInspector
     <Serializable()> Public Class MSSqlInspector
         Inherits BaseInspector
 
-        Private ReplaceCreateOrAlertPrefixPattern As String = "^(create)|(alter)"
+        Private ReplaceCreateOrAlertPrefixPattern As String = "^(create|alter)"
 
 #Region " Properties "
         Public Overrides ReadOnly Property DBProvider() As DBEntities.DBProviders
@@ -218,10 +218,9 @@ Namespace DBInspector
                 End If
 
 
-                ' The drop-and-recreate path is taken only when both columns are computed and
-                ' their expressions differ. When just one side is computed, the code falls through
-                ' to ALTER COLUMN.
-                If SourceCol.IsComputed AndAlso DestCol.IsComputed AndAlso SourceCol.ComputedText <> DestCol.ComputedText Then
+                ' The drop-and-recreate path is taken whenever either column is computed.
+                ' Otherwise the code falls through to ALTER COLUMN.
+                If SourceCol.IsComputed OrElse DestCol.IsComputed Then
                     'MS Server can execute an alter table statement to change a 'normal column to a computed column
                     'but it will fail if a computed column is changed, then drop the column and recreate it.
                     SqlCmd.SQL.Add("ALTER TABLE " & T.Name(True, True) & " DROP COLUMN " & SourceCol.Name(True) & ";")
@@ -229,6 +228,9 @@ Namespace DBInspector
                     GenerateCreateColumnSQL(SqlCmd, T, SourceCol)
                 Else
 
+                    If SourceCol.AutoIncrement AndAlso ColDesc.EndsWith("IDENTITY NOT NULL ") Then
+                        ColDesc = ColDesc.Substring(0, ColDesc.Length - "IDENTITY NOT NULL ".Length) & "NOT NULL "
+                    End If
                     sql = "ALTER TABLE " & T.Name(True, True) & " ALTER COLUMN " & ColDesc & ";"
                     SqlCmd.SQL.Add(sql)
                 End If
@@ -432,9 +434,9 @@ Namespace DBInspector
                             ' space, ']' or a non-word character. The appended space lets a name
                             ' at the very end of the text match. Example: "Orders" matches
                             ' "dbo.Orders " and "[Orders]" but not "OrdersArchive". The name is
-                            ' inserted into the pattern unescaped, and matches inside SQL comments
+                            ' inserted into the pattern escaped, and matches inside SQL comments
                             ' also count.
-                            Dim mc As MatchCollection = Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & ReferencedView.Name & "[ \]\W]+", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+                            Dim mc As MatchCollection = Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & Regex.Escape(ReferencedView.Name) & "[ \]\W]+", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
 
                             'See if the SourceView.Content includes the name of ReferencedView
                             If mc.Count > 0 Then
