@@ -72,7 +72,7 @@ Namespace DBInspector
         Public Overloads Overrides Sub GenerateAlterColumnSQL(ByVal SqlCmd As SqlCommand, ByVal T As Table, ByVal SourceCol As Column, ByVal DestCol As Column)
             Try
                 Dim ColDesc As String = GetDBColumnDescription(SourceCol)
-                SqlCmd.SQL.Add("ALTER TABLE " & T.Name(True, True) & " ALTER COLUMN " & ColDesc & ";")
+                SqlCmd.SQL.Add("ALTER TABLE " & T.Name(True, True) & " MODIFY COLUMN " & ColDesc & ";")
             Catch ex As Exception
                 SqlCmd.UserComment.Append(ex.Message)
             End Try
@@ -108,7 +108,7 @@ Namespace DBInspector
             ' the message.
             Select Case ColType
                 Case MSAccessColumnTypes.DBTYPE_WLONGVARCHAR
-                    coltypename = "MEMO"
+                    coltypename = "LONGTEXT"
                 Case MSAccessColumnTypes.DBTYPE_WVARCHAR
                     coltypename = "TEXT"
                     ' Example: MaxLength 50 gives "TEXT(50)".
@@ -118,7 +118,7 @@ Namespace DBInspector
                 Case MSAccessColumnTypes.DBTYPE_BOOL
                     coltypename = "BIT"
                 Case MSAccessColumnTypes.DBTYPE_UI1
-                    coltypename = "BYTE"
+                    coltypename = "TINYINT UNSIGNED"
                 Case MSAccessColumnTypes.DBTYPE_R4
                     coltypename = "SINGLE"
                 Case MSAccessColumnTypes.DBTYPE_I2
@@ -130,9 +130,10 @@ Namespace DBInspector
                 Case MSAccessColumnTypes.DBTYPE_R8
                     coltypename = "DOUBLE"
                 Case MSAccessColumnTypes.DBTYPE_LONGVARBINARY
-                    coltypename = "LONGBINARY"
+                    coltypename = "LONGBLOB"
                 Case MSAccessColumnTypes.DBTYPE_CY
-                    coltypename = "MONEY"
+                    coltypename = "DECIMAL"
+                    coltypeinfo = "(19,4)"
                 Case Else
                     Throw New Exception("Column " & C.Name(True) & " has an unsupported data type '" & CType(C.SQLColumnType, ColumnTypes).ToString & "'")
             End Select
@@ -144,9 +145,9 @@ Namespace DBInspector
                 Return ""
             End Try
 
-            ' As with SQL Server, IDENTITY always forces NOT NULL regardless of IsNullable.
+            ' AUTO_INCREMENT always forces NOT NULL regardless of IsNullable.
             If C.AutoIncrement Then
-                DBExpression &= "IDENTITY NOT NULL "
+                DBExpression &= "NOT NULL AUTO_INCREMENT "
             Else
 
                 If C.IsNullable Then
@@ -241,7 +242,7 @@ Namespace DBInspector
                             ' This uses the same name-boundary rule as the SQL Server version: a
                             ' space, '[' or '.' before the name, and a space, ']' or non-word
                             ' character after it.
-                            Dim mc As MatchCollection = Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & ReferencedView.Name & "[ \]\W]+", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+                            Dim mc As MatchCollection = Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & Regex.Escape(ReferencedView.Name) & "[ \]\W]+", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
 
                             'See if the SourceView.Content includes the name of ReferencedView
                             If mc.Count > 0 Then
