@@ -231,7 +231,7 @@ Public MustInherit Class OleDBInspector
                         ' still has a following character for the pattern. A match needs a space,
                         ' "[" or "." before the name and a space, "]" or non-word character after
                         ' it.
-                        Dim Matches As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & CheckView.Name & "[ \]\W]+", System.Text.RegularExpressions.RegexOptions.Multiline Or System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                        Dim Matches As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(SourceView.Content & " ", "[ \[\.]+" & System.Text.RegularExpressions.Regex.Escape(CheckView.Name) & "[ \]\W]+", System.Text.RegularExpressions.RegexOptions.Multiline Or System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
                         If Matches.Count > 0 Then
                             sDependencyMsg.Append(CheckView.Name)
