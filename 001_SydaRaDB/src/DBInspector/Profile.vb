@@ -89,8 +89,14 @@ Namespace DBInspector
 
         Dim LogCmd As New Text.StringBuilder(" ", 100, True)
         Dim s As String
+        Dim MaskNext As Boolean = False
         For Each s In Cmd
-            LogCmd.Append(s)
+            If MaskNext Then
+                LogCmd.Append("*****")
+            Else
+                LogCmd.Append(s)
+            End If
+            MaskNext = Conversion.ToText(s).ToLower.EndsWith("password")
         Next
         Trace.WriteLine("Processing command line: " & LogCmd.ToString, "info")
 
