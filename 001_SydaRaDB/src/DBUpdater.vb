@@ -31,11 +31,16 @@ Public Class DBUpdater
         Dim TableName As String = st.GetFrame(1).GetMethod.Name.Replace("Update", "")
         Dim dbu As New SydaRa.DB.DBUpdater(TableName, "", "'", ShowBooleanValuesAsBitValues)
         For i As Integer = 2 To st.GetFrame(1).GetMethod.GetParameters.Length - 1
-            Dim typeTxt As String = Params(i).GetType.ToString
+            Dim typeTxt As String
+            If Params(i) Is Nothing Then
+                typeTxt = st.GetFrame(1).GetMethod.GetParameters(i).ParameterType.ToString
+            Else
+                typeTxt = Params(i).GetType.ToString
+            End If
             Select Case typeTxt
                 Case GetType(String).ToString
                     dbu.AddField(st.GetFrame(1).GetMethod.GetParameters(i).Name, CStr(Params(i)))
-                Case GetType(Double).ToString, GetType(Int32).ToString
+                Case GetType(Double).ToString, GetType(Int32).ToString, GetType(Decimal).ToString, GetType(Int64).ToString, GetType(Single).ToString
                     dbu.AddField(st.GetFrame(1).GetMethod.GetParameters(i).Name, CDbl(Params(i)), True)
                 Case GetType(Boolean).ToString
                     dbu.AddField(st.GetFrame(1).GetMethod.GetParameters(i).Name, CBool(Params(i)))
@@ -103,7 +108,7 @@ Public Class DBUpdater
         If Val = 0 And InsertZeroValuesAsNull Then
             Fields(Name) = "NULL"
         Else
-            Fields(Name) = Val.ToString
+            Fields(Name) = Val.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
     End Sub
     Public Function UpdateSQL() As String
