@@ -19,7 +19,7 @@ Public Class MSAccess
             ConnectionString = ConnectionString & "User Id=" & UserID & ";"
         End If
         If Password <> "" Then
-            ConnectionString = ConnectionString & "Jet OLEDB:Database Password=" & Password & ";"
+            ConnectionString = ConnectionString & "Password=" & Password & ";"
         End If
     End Sub
     Public Overrides ReadOnly Property Description() As String
