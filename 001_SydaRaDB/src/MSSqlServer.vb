@@ -136,7 +136,7 @@ Public Class MSSqlServer : Inherits BaseDatabase
         ' AllowDBNull. Everything else comes from the system tables in db_GetColumnsDT.
         SchemaDT = GetDT("select top 1 * from " & QualifiedTableName, True)
 
-        Dim UserColumnsDT As DataTable = db_GetColumnsDT(TableName)
+        Dim UserColumnsDT As DataTable = db_GetColumnsDT(QualifiedTableName)
 
         For Each sysCol As DataColumn In SchemaDT.Columns
 
@@ -176,7 +176,7 @@ Public Class MSSqlServer : Inherits BaseDatabase
                     Catch ex As Exception
                         Trace.WriteLine("Column " & sysCol.ColumnName & " has an unrecognised data type '" & ColTypeString & "'", "error")
                     End Try
-                    If blType = DBInspector.DBEntities.ColumnTypes.nvarchar Or blType = DBInspector.DBEntities.ColumnTypes.nchar Then
+                    If (blType = DBInspector.DBEntities.ColumnTypes.nvarchar Or blType = DBInspector.DBEntities.ColumnTypes.nchar) AndAlso Length > 0 Then
                         ' syscolumns.length counts bytes, and nchar and nvarchar use two bytes per
                         ' character. For example, nvarchar(50) is stored as 100 and reported as
                         ' 50.
@@ -367,7 +367,7 @@ Public Class MSSqlServer : Inherits BaseDatabase
         SQL &= " dbo.syscolumns.scale AS SCALE,"
         SQL &= " default_values.name as DEFAULT_CONSTRAINT_NAME"
         SQL &= " FROM dbo.sysobjects"
-        SQL &= " INNER JOIN dbo.syscolumns ON (dbo.sysobjects.id=dbo.syscolumns.id AND dbo.sysobjects.xtype='U' AND dbo.sysobjects.name=@TableName)"
+        SQL &= " INNER JOIN dbo.syscolumns ON (dbo.sysobjects.id=dbo.syscolumns.id AND dbo.sysobjects.xtype='U' AND dbo.sysobjects.id=OBJECT_ID(@TableName))"
         ' sysname shares its xtype with nvarchar. Excluding it keeps nvarchar columns from being
         ' returned twice.
         SQL &= " INNER JOIN dbo.systypes ON (dbo.syscolumns.xtype=dbo.systypes.xtype AND dbo.systypes.name <> 'sysname')"
@@ -464,7 +464,7 @@ Public Class MSSqlServer : Inherits BaseDatabase
         Catch ex As Exception
             Throw New Exception("Could not query database: " & ex.Message)
         Finally
-            Cmd.Dispose()
+            If Cmd IsNot Nothing Then Cmd.Dispose()
         End Try
     End Sub
 
@@ -487,14 +487,14 @@ Public Class MSSqlServer : Inherits BaseDatabase
                 If DT = Nothing Then
                     Return "NULL"
                 Else
-                    ' Writes an ISO-like date with a 12-hour clock. Some cultures give the
-                    ' designator as "a.m." or "p.m.", and the next line shortens those to "am" and
+                    ' Writes an ISO-like date with a 24-hour clock in the invariant culture. The
+                    ' next line shortens any "a.m." or "p.m." to "am" and
                     ' "pm".
-                    Dim tempdate As String = "'" & DT.ToString("yyyy-MM-dd hh:mm:ss tt") & "'"
+                    Dim tempdate As String = "'" & DT.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                     Return tempdate.Replace("a.m.", "am").Replace("p.m.", "pm")
                 End If
             Case DBInspector.DBEntities.ColumnTypes.money, DBInspector.DBEntities.ColumnTypes.decimal, DBInspector.DBEntities.ColumnTypes.real
-                Return Conversion.ToDouble(FieldValue).ToString
+                Return Conversion.ToDouble(FieldValue).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
             Case DBInspector.DBEntities.ColumnTypes.bit
                 If FieldValue = "" Then
                     Return "NULL"
