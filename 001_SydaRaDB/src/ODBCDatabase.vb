@@ -185,10 +185,10 @@ Public Class MySql
             cmd.CommandTimeout = CommandTimeout
             cmd.ExecuteNonQuery()
 
-            If DBU.PrimaryKeyName <> "" Then
-                ' The returned key is the largest value in the key column after the statement
-                ' runs, for an insert or an update alike.
-                SQL = "select max(" & DBU.PrimaryKeyName & ") from " & DBU.TableName
+            If DBU.PrimaryKeyName <> "" AndAlso DBU.WhereClause = "" Then
+                ' The returned key is the one that this connection's insert generated.
+                SQL = "select LAST_INSERT_ID()"
+                cmd.Dispose()
                 cmd = New OdbcCommand(SQL, DBConn)
                 cmd.CommandTimeout = CommandTimeout
                 ' The scalar result is converted to Integer on assignment.
@@ -347,13 +347,25 @@ Public Class ODBCDatabase
     Public Overrides Function GetDT(SQL As String, Optional FillSchema As Boolean = False) As DataTable
         Dim cmd As New OdbcCommand(SQL, DBConn)
         cmd.CommandTimeout = CommandTimeout
-        ' FillSchema is not used here. Columns carry only the name and data type from the reader
-        ' schema, not keys, lengths or nullability.
+        ' When FillSchema is set, the adapter loads keys, lengths, identity and nullability before
+        ' the rows. Otherwise columns carry only the name and data type from the reader schema.
+        If FillSchema Then
+            Dim adapter As New OdbcDataAdapter(cmd)
+            Dim schemaDt As New DataTable
+            adapter.FillSchema(schemaDt, SchemaType.Mapped)
+            adapter.Fill(schemaDt)
+            cmd.Dispose()
+            Return schemaDt
+        End If
         Dim dr As OdbcDataReader = cmd.ExecuteReader()
-        Dim dt As DataTable = ConvertDataReaderToDataTable(dr)
-        cmd.Dispose()
-        ' The reader is closed here, after every row has been copied.
-        dr.Close()
+        Dim dt As DataTable = Nothing
+        Try
+            dt = ConvertDataReaderToDataTable(dr)
+        Finally
+            cmd.Dispose()
+            ' The reader is closed here, after every row has been copied or when copying fails.
+            dr.Close()
+        End Try
         Return dt
     End Function
 
