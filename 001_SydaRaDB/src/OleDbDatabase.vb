@@ -398,7 +398,7 @@ Public MustInherit Class OleDbDatabase
             ' message.
             Throw New Exception("Could not query database: " & ex.Message)
         Finally
-            TheCommand.Dispose()
+            If TheCommand IsNot Nothing Then TheCommand.Dispose()
         End Try
     End Sub
 
@@ -419,12 +419,11 @@ Public MustInherit Class OleDbDatabase
             TheCommand.CommandTimeout = CommandTimeout
             TheCommand.ExecuteNonQuery()
 
-            ' Reads the table's largest key value, which is the new row's key only when keys
-            ' grow with each insert. rval stays 0 when PrimaryKeyName is empty.
-            If DBU.PrimaryKeyName <> "" Then ' try getting the primary key value for new records
-                ' PrimaryKeyName and TableName go into the statement as given, so names that
-                ' need brackets must already carry them.
-                SQL = "select max(" & DBU.PrimaryKeyName & ") from " & DBU.TableName
+            ' Reads the key that this connection's insert generated. rval stays 0 after an update
+            ' or when PrimaryKeyName is empty.
+            If DBU.PrimaryKeyName <> "" AndAlso DBU.WhereClause = "" Then ' try getting the primary key value for new records
+                SQL = "select @@IDENTITY"
+                TheCommand.Dispose()
                 TheCommand = New OleDbCommand(SQL, DBConn)
                 TheCommand.CommandTimeout = CommandTimeout
                 rval = CInt(TheCommand.ExecuteScalar())
@@ -433,7 +432,7 @@ Public MustInherit Class OleDbDatabase
         Catch ex As Exception
             Throw New Exception("Could not query database: " & ex.Message)
         Finally
-            TheCommand.Dispose()
+            If TheCommand IsNot Nothing Then TheCommand.Dispose()
         End Try
         Return rval
     End Function
@@ -489,15 +488,15 @@ Public MustInherit Class OleDbDatabase
                 rval = "'" & FieldValue & "'"
 
             Case ColumnTypes.datetime, ColumnTypes.smalldatetime
-                ' Access date literals sit between # marks. h is the 12-hour clock, and t is
-                ' the first letter of the AM/PM designator, which keeps morning and afternoon
+                ' Access date literals sit between # marks. H is the 24-hour clock, written
+                ' with invariant separators, which keeps morning and afternoon
                 ' apart.
-                rval = "#" & CDate(FieldValue).ToString("yyyy-MM-dd h:mm:ss t") & "#"
+                rval = "#" & CDate(FieldValue).ToString("yyyy-MM-dd H:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
             Case ColumnTypes.decimal, ColumnTypes.money, ColumnTypes.real, ColumnTypes.float, ColumnTypes.numeric, ColumnTypes.smallmoney
                 ' A value that is not numeric throws InvalidCastException instead of being
                 ' quoted.
-                rval = CDbl(FieldValue).ToString
+                rval = CDbl(FieldValue).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
             Case ColumnTypes.bigint, ColumnTypes.int, ColumnTypes.smallint, ColumnTypes.tinyint
                 ' CLng rounds halves to even. For example, "2.5" gives 2 and "3.5" gives 4.

@@ -16,15 +16,16 @@ Namespace OleDb
     ''' <summary>
     ''' Access to SQLite. Statements are split into tokens so that string literals, [names] and
     ''' #dates# are never mistaken for SQL. Rules: #date# becomes 'yyyy-MM-dd HH:mm:ss'; TOP n
-    ''' becomes LIMIT n; a + chain with a string literal in it becomes ||; Mid becomes substr (Str is
-    ''' the SQL function JetStr); MSysObjects becomes a query over sqlite_master; Jet DDL types become
-    ''' SQLite's, and what SQLite cannot alter is skipped. True/False, [names], "strings", LIKE '%',
+    ''' becomes LIMIT n; @@IDENTITY becomes last_insert_rowid(); a + chain with a string literal in
+    ''' it becomes ||; Mid becomes substr (Str is the SQL function JetStr); MSysObjects becomes a
+    ''' query over sqlite_master; Jet DDL types become SQLite's, and what SQLite cannot alter is
+    ''' skipped. True/False, [names], "strings", LIKE '%',
     ''' bracketed joins, UNION and IN (select) are SQLite's already.
     ''' </summary>
     Friend Module AccessSql
 
         ''' <summary>The formats the program writes #date# literals in, with the current culture.</summary>
-        Private ReadOnly DateFormats As String() = {"d MMM yyyy", "d MMM yyyy H:mm:ss", "yyyy MM d HH:mm:ss", "yyyy-MM-dd h:mm:ss t"}
+        Private ReadOnly DateFormats As String() = {"d MMM yyyy", "d MMM yyyy H:mm:ss", "yyyy MM d HH:mm:ss", "yyyy-MM-dd H:mm:ss"}
 
         ''' <summary>Access functions renamed to their SQLite namesake.</summary>
         Private ReadOnly Functions As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {{"Mid", "substr"}}
@@ -41,7 +42,7 @@ Namespace OleDb
             {"TEXT", "''"}, {"VARCHAR", "''"}, {"DATETIME", "'1899-12-30 00:00:00'"}, {"BLOB", "x''"}}
 
         Private Const Ident As String = "(\[[^\]]*\]|[^\s(]+)"
-        Private ReadOnly Token As New Regex("\s+|'(?:[^']|'')*'|""(?:[^""]|"""")*""|\[[^\]]*\]|#[^#']*#|\w+|.", RegexOptions.Singleline)
+        Private ReadOnly Token As New Regex("\s+|'(?:[^']|'')*'|""(?:[^""]|"""")*""|\[[^\]]*\]|#[^#']*#|@@\w+|\w+|.", RegexOptions.Singleline)
         Private ReadOnly NoOp As New Regex("^\s*ALTER\s+TABLE\s+" & Ident & "\s+(ALTER\s+COLUMN|ADD\s+CONSTRAINT|DROP\s+CONSTRAINT)\b", RegexOptions.IgnoreCase)
         Private ReadOnly CreateTable As New Regex("^(?<head>\s*CREATE\s+TABLE\s+" & Ident & "\s*\()(?<cols>.*)(?<tail>\)\s*;?\s*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Private ReadOnly AddColumn As New Regex("^(?<head>\s*ALTER\s+TABLE\s+" & Ident & "\s+ADD\s+COLUMN\s+)(?<cols>.*?)(?<tail>\s*;?\s*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
@@ -76,6 +77,8 @@ Namespace OleDb
                 Dim W As String = T(S(K))
                 If W.StartsWith("#") AndAlso W.Length > 1 Then
                     T(S(K)) = "'" & SqlDate(ParseDate(W.Trim("#"c))) & "'"
+                ElseIf W.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
+                    T(S(K)) = "last_insert_rowid()"
                 ElseIf W.Equals("MSysObjects", StringComparison.OrdinalIgnoreCase) Then
                     T(S(K)) = MSysObjects
                 ElseIf Functions.ContainsKey(W) AndAlso K + 1 < S.Count AndAlso T(S(K + 1)) = "(" Then
