@@ -73,6 +73,7 @@ Public Class AddNotificationForm
 
         Try
 
+            TrustID = Conversion.ToInteger(dr("TrustID"))
             Admin.SetDropDown(DrpTrusts, Conversion.ToInteger(dr("TrustID")))
             Admin.SetDropDown(DrpTypes, Conversion.ToText(dr("AlertItemRef")))
             AlertItemRef = Conversion.ToText(dr("AlertItemRef"))
