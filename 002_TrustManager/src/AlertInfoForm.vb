@@ -31,10 +31,9 @@ Public Class AlertInfoForm
     Public FadeOutOnClose As Boolean = True
     Public IncludePreviousDates As Boolean
     ''' <summary>
-    ''' Yesterday and Tomorrow are worked out once, when the form is created, while the
-    ''' colouring also checks the current date each time it runs.
+    ''' Tomorrow is worked out once, when the form is created, while the colouring also checks
+    ''' the current date each time it runs.
     ''' </summary>
-    Private Yesterday As Date = DateTime.Now.AddDays(-1).Date
     Private Tomorrow As Date = DateTime.Now.AddDays(1).Date
     Private IsLoaded As Boolean = False
 
@@ -144,7 +143,7 @@ Public Class AlertInfoForm
         End If
         ' Tasks from before today are dark red, today's tasks are black, and tomorrow and
         ' later are blue.
-        If TI.WhenOccurs.Date <= Yesterday Then
+        If TI.WhenOccurs.Date <= Date.Today.AddDays(-1) Then
             LI.ForeColor = Color.DarkRed
         ElseIf TI.WhenOccurs.Date = Date.Today.Date Then
             LI.ForeColor = Color.Black
@@ -256,6 +255,7 @@ Public Class AlertInfoForm
             DR = TrustsDB.CalendarDB.GetItem(Database, CalendarID).Rows(0)
         Catch ex As Exception
             MessageBox.ShowMessage("Could not load notification", MessageBox.Buttons.Yes, ex)
+            Exit Sub
         Finally
             Database.CloseConnection()
         End Try
