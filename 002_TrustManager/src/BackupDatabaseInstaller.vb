@@ -92,7 +92,10 @@ Imports SydaRa
 
         Finally
             If Not SettingsForm Is Nothing Then SettingsForm.Dispose()
-            If Not NewTraceListener Is Nothing Then NewTraceListener.Dispose()
+            If Not NewTraceListener Is Nothing Then
+                Trace.Listeners.Remove(NewTraceListener)
+                NewTraceListener.Dispose()
+            End If
         End Try
 
     End Sub
