@@ -112,8 +112,8 @@ Public Class BaseForm
             Dim tStart As Double = Me.Opacity
             ' Opacity rises by 0.1 every 50 ms, so going from 0 to 1 takes about 11 steps, roughly
             ' half a second.
-            While tStart <= Me.MaxOpacity And Not Me.IsDisposed And Not Me.CancelFadeIn
-                tStart += 0.1
+            While tStart < Me.MaxOpacity And Not Me.IsDisposed And Not Me.CancelFadeIn
+                tStart = Math.Min(tStart + 0.1, Me.MaxOpacity)
                 Me.Invoke(Me.SetOpacityMarshaller, New Object() {tStart})
                 System.Threading.Thread.Sleep(50)
             End While
