@@ -100,8 +100,16 @@ Public Class BaseLabel
             ' The brush is rebuilt so the gradient spans the new width, using the current
             ' ForeColor.
             If Me.ClientRectangle.Height > 0 And Me.ClientRectangle.Width > 0 Then
+                If Me.UnderlineBrush IsNot Nothing Then Me.UnderlineBrush.Dispose()
                 Me.UnderlineBrush = New System.Drawing.Drawing2D.LinearGradientBrush(Me.ClientRectangle, Me.ForeColor, Color.Transparent, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
             End If
         Catch : End Try
+    End Sub
+
+    Private Sub BaseLabel_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Me.UnderlineBrush IsNot Nothing Then
+            Me.UnderlineBrush.Dispose()
+            Me.UnderlineBrush = Nothing
+        End If
     End Sub
 End Class
