@@ -85,6 +85,7 @@ Public Class BaseToolBarButton
         Me.OnImage = Me.Image
         If Me.Image Is Nothing Then
             Me.OnImage = Me.Image
+            Me.OffImage = Nothing
         Else
             Me.OffImage = ImageDB.CreateGrayScale(Me.Image)
         End If
@@ -132,9 +133,10 @@ Public Class BaseToolBarButton
                 ' Text is centred in the bottom 20 pixels, which covers the whole height of a
                 ' default 20-high button.
                 Dim rectF As New System.Drawing.RectangleF(0, Me.Height - 20, Me.Width, 20)
-                Dim format As New StringFormat()
-                format.Alignment = StringAlignment.Center
-                pevent.Graphics.DrawString(Me.Text, Me.Font, Me.TextBrush, rectF, format)
+                Using format As New StringFormat()
+                    format.Alignment = StringAlignment.Center
+                    pevent.Graphics.DrawString(Me.Text, Me.Font, Me.TextBrush, rectF, format)
+                End Using
             End If
             Exit Sub
 
