@@ -72,20 +72,23 @@ Public Class SetBindings
         If FileExists = False Then
             ' A new document cannot be created without a name. The host is asked to prompt for one
             ' instead.
-            If Me.DocDetails.FileName = "" Then
+            If Me.DocDetails Is Nothing OrElse Me.DocDetails.FileName = "" Then
                 RaiseEvent RequestNameEdit("Please enter a name before editing your Word document")
                 Exit Sub
             End If
             If MessageBox.ShowMessage("This will create a new Microsoft Word document to use as a template for Trust Manager. Once you have saved the document, you must press the 'Reload Bookmarks' button on this form to begin binding information from Trust Manager. Please refer to the Help manual for detailed instructions." & vbNewLine & vbNewLine & "Continue?", MessageBox.Buttons.YesNo, Nothing) = MessageBox.MsgResult.No Then Exit Sub
 
+            Dim AppWord As Microsoft.Office.Interop.Word.Application = Nothing
             Try
-                Dim AppWord As New Microsoft.Office.Interop.Word.Application
+                AppWord = New Microsoft.Office.Interop.Word.Application
                 Dim NewDoc As Microsoft.Office.Interop.Word.Document = AppWord.Documents.Add()
                 NewDoc.SaveAs(Me.DocDetails.PathToWordTemplate)
                 FileExists = True
             Catch Ex As Exception
                 MessageBox.ShowMessage("Trust Manager could not create your Word document. Please create one manually through Microsoft Word, and then reference it from the Trust Manager Document Template Manager", MessageBox.Buttons.Yes, Nothing)
                 Exit Sub
+            Finally
+                If AppWord IsNot Nothing Then AppWord.Quit()
             End Try
         End If
 
