@@ -276,10 +276,12 @@ Public Class ViewDocumentsForm
 
             DocIsSaved = Me.CurrentDocument.SaveToDisk
 
-            Me.MMDelete.Enabled = True
-            Me.TBDelete.Enabled = True
-            Me.MMGenerate.Enabled = True
-            Me.TBGenerate.Enabled = True
+            If DocIsSaved Then
+                Me.MMDelete.Enabled = True
+                Me.TBDelete.Enabled = True
+                Me.MMGenerate.Enabled = True
+                Me.TBGenerate.Enabled = True
+            End If
 
         Catch EX As Exception
             MsgBox(EX.Message, MsgBoxStyle.OkOnly, "Save failed")
@@ -293,7 +295,7 @@ Public Class ViewDocumentsForm
             Me.BindCurrentTemplates()
         End If
 
-        Me.IsSaved = True
+        Me.IsSaved = DocIsSaved
 
         Return DocIsSaved
     End Function
@@ -526,6 +528,7 @@ Public Class ViewDocumentsForm
         ' Going through the CurrentDocument setter means the unsaved-changes prompt runs before
         ' the form closes.
         Me.CurrentDocument = New WordDocument '  free up the file from the user
+        If Not Me.IsSaved Then e.Cancel = True
     End Sub
 
     Private Sub MMExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MMExit.Click
