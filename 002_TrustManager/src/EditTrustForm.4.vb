@@ -42,6 +42,9 @@ Partial Public Class EditTrustForm
             Next
             ' This rebinds once after the loop, so the list shows whatever actually remains.
             BindAlerts(Database)
+            If Errors <> "" Then
+                MessageBox.ShowMessage("Some items could not be deleted" & ControlChars.NewLine & Errors, MessageBox.Buttons.Yes, Nothing)
+            End If
         Catch ex As Exception
             MessageBox.ShowMessage("Some items could not be deleted", MessageBox.Buttons.Yes, ex)
         Finally
@@ -142,6 +145,7 @@ Partial Public Class EditTrustForm
             If F.SelectedPersonID > 0 _
             AndAlso F.SelectedPersonID = ClientID1 Then
                 MessageBox.ShowMessage("You have already added this client to this Trust", MessageBox.Buttons.Yes, Nothing)
+                F.Dispose()
                 Exit Sub
             End If
             Try
@@ -265,9 +269,11 @@ Partial Public Class EditTrustForm
             Finally
                 Database.CloseConnection()
             End Try
-            LblClient1.Text = PersonDB.ParsePersonNameReversed(R)
-            If ToBoolean(R("Deleted")) Then
-                LblClient1.Text &= " (inactive)"
+            If R IsNot Nothing Then
+                LblClient1.Text = PersonDB.ParsePersonNameReversed(R)
+                If ToBoolean(R("Deleted")) Then
+                    LblClient1.Text &= " (inactive)"
+                End If
             End If
         ElseIf ClientID2 Then
             ' Client 1 is cleared but client 2 is set, so client 2 moves into the first slot. This
@@ -465,6 +471,9 @@ Partial Public Class EditTrustForm
                             Database.OpenConnection()
                             Dim R As DataRow = PersonDB.GetPeople(Database, F.PersonID, False, True, True).Rows(0)
                             I.Text = ToText(R("DisplayName"))
+                            If ToBoolean(R("Deleted")) Then
+                                I.Text &= " (inactive)"
+                            End If
                         Finally
                             Database.CloseConnection()
                         End Try
@@ -546,6 +555,7 @@ Partial Public Class EditTrustForm
         ' The list is rebound whatever the dialog returned, since the notification may have been
         ' changed there.
         F.ShowDialog()
+        F.Dispose()
         Try
             Database.OpenConnection()
             BindAlerts(Database)
