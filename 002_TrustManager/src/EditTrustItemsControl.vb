@@ -115,6 +115,8 @@ Public Class EditTrustItemsControl
     Private Sub BindTrust()
         ' Reset on every call because the count below only adds.
         NumberOfClients = 0
+        Client1 = Nothing
+        Client2 = Nothing
 
         Try
             [Global].Database.OpenConnection()
@@ -259,6 +261,7 @@ Public Class EditTrustItemsControl
 
     Private Sub OnGiftDeleted(ByVal Obj As Object, ByVal E As DataRowChangeEventArgs)
         SumGifts()
+        IsSaved = False
     End Sub
 
     ''' <summary>
