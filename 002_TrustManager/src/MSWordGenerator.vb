@@ -38,9 +38,9 @@ Public Class MSWordGenerator
                 Case "property"
                     If args.Length > 0 Then t.InvokeMember(itm, BindingFlags.SetField Or BindingFlags.SetProperty, Nothing, TypeInstance, args)
             End Select
-            If prop.GetElementsByTagName("property").Count > 0 Then
+            If prop.SelectNodes("property").Count > 0 Then
                 propValue = t.InvokeMember(itm, BindingFlags.Instance Or BindingFlags.GetField Or BindingFlags.GetProperty, Nothing, TypeInstance, Nothing)
-                SetProperties(propValue, prop.GetElementsByTagName("property"))
+                SetProperties(propValue, prop.SelectNodes("property"))
                 t.InvokeMember(itm, BindingFlags.SetField Or BindingFlags.SetProperty, Nothing, TypeInstance, New Object() {propValue})
             End If
         Next
