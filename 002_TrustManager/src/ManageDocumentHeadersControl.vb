@@ -48,6 +48,7 @@ Public Class ManageDocumentHeadersControl
             LstDocHeaders.DataSource = New System.IO.DirectoryInfo(Folder).GetFiles
             LstDocHeaders.DisplayMember = "Name"
         Catch ex As Exception
+            MessageBox.ShowMessage("The header images could not be loaded: " & ex.Message, MessageBox.Buttons.Yes, ex)
         End Try
     End Sub
 
