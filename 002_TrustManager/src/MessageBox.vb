@@ -184,6 +184,7 @@ Public Class MessageBox
             messageDialog.Text = "User Input Required"
             If MultiLine Then
                 messageDialog.TxtInput.Multiline = True
+                messageDialog.TxtInput.AcceptsReturn = True
                 messageDialog.Height = 250
                 messageDialog.TxtInput.Height = 70
             End If
