@@ -64,6 +64,8 @@ Public Class SearchCalendarControl
             RaiseEvent RequestRefreshDays(Days)
         Catch ex As Exception
             MessageBox.ShowMessage("Your notification was saved, but could not be rebound", MessageBox.Buttons.Yes, ex)
+        Finally
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
