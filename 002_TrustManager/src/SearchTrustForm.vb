@@ -40,6 +40,7 @@ Public Class SearchTrustForm
             CtlSearch.SearchTrusts()
         Catch ex As Exception
             Trace.WriteLine(ex.ToString)
+            MessageBox.ShowMessage("Unable to load the trust search", MessageBox.Buttons.Yes, ex)
         End Try
     End Sub
 
