@@ -380,7 +380,7 @@ Public Class SelectDatabaseForm
                     ' change. A failed backup aborts the upgrade untouched. The name is "<backup
                     ' dir>\TrustManager.bbd.bak_beforeupgrade_<timestamp>".
                     Try
-                        BackupPath = IO.Path.Combine(Admin.GetBackupPath(), DestDB.Name) & ".bak_beforeupgrade_" & Date.Now.ToString("yyyyMMddhhmmss")
+                        BackupPath = IO.Path.Combine(Admin.GetBackupPath(), DestDB.Name) & ".bak_beforeupgrade_" & Date.Now.ToString("yyyyMMddHHmmss")
                         Trace.WriteLine("Backing up existing database to " & BackupPath)
                         IO.File.Copy(DestDB.FullName, BackupPath, True)
                     Catch ex As Exception
