@@ -226,9 +226,10 @@ Public Class SelectGiftForm
                 SelectedGiftID = TrustDB.AddGift( _
                         Database, TrustID, TxtDesc.Text, DTPWhenCreated.Value, Amount1, Amount2)
             Catch ex As Exception
-                ' When AddGift throws, SelectedGiftID keeps its earlier value and the form still
-                ' closes.
+                ' When AddGift throws, SelectedGiftID keeps its earlier value and the form stays
+                ' open.
                 MsgBox("Your gift could not be saved: " & ex.Message)
+                Exit Sub
             Finally
                 Database.CloseConnection()
             End Try
