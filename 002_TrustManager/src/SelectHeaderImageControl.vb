@@ -46,10 +46,12 @@ Public Class SelectHeaderImageControl
             ' then selects the new one.
             BindFiles()
         ElseIf Not File.Exists AndAlso File.Name.StartsWith("No header") Then
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = Nothing
         Else
             Try
                 Dim Img As Image = Image.FromFile(File.FullName)
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = Img
             Catch ex As Exception
                 PictureBox1.Image = Nothing
