@@ -71,8 +71,18 @@ Public Class SydaRaTree
 
     Public Sub RemoveItems()
 
-        ' Resetting both counters makes the next AddItem start again at the top.
+        Dim Items(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(Items, 0)
         Me.Controls.Clear()
+        For Each C As Control In Items
+            Dim Removed As TreeItem = TryCast(C, TreeItem)
+            If Removed IsNot Nothing Then
+                RemoveHandler Removed.ItemResized, AddressOf OnItemResize
+                RemoveHandler Removed.RequestDelete, AddressOf OnRequestDelete
+            End If
+            C.Dispose()
+        Next
+        ' Resetting both counters makes the next AddItem start again at the top.
         TopOfNextItem = 0
         NextVerticalIndex = 0
 
@@ -134,7 +144,7 @@ Public Class SydaRaTree
     Private Sub OnRequestDelete(ByVal Item As TreeItem)
 
         ' Disposing the item also removes it from Controls.
-        Dim Delta As Integer = -Item.Height
+        Dim Delta As Integer = -(Item.Height + ItemSpacing)
 
         For Each I0 As TreeItem In Me.Controls
 
