@@ -83,7 +83,7 @@ Public Class SystemTray
         Catch ex As Exception
             Trace.WriteLine(ex.ToString)
         Finally
-            form.Dispose()
+            If Not form Is Nothing Then form.Dispose()
         End Try
         SystemTrayIcon.Visible = True
         IconMenu = New System.Windows.Forms.ContextMenu()
