@@ -62,6 +62,7 @@ Public Class TestReport
             xslt.Load("c:\temp\cds.xslt")
 
             xtw = New XmlTextWriter("c:\temp\cds.html", Encoding.Default)
+            xslt.Transform(xml, Nothing, xtw)
             xtw.Close()
 
             ' Starting an .html path opens it with the program the shell associates with that file
