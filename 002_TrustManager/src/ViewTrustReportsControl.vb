@@ -78,6 +78,8 @@ Public Class ViewTrustReportsControl
             Try
                 [Global].Database.OpenConnection()
                 BindDocuments([Global].Database)
+            Catch ex As Exception
+                MessageBox.ShowMessage("The list could not be refreshed", MessageBox.Buttons.Yes, ex)
             Finally
                 [Global].Database.CloseConnection()
             End Try
@@ -234,7 +236,8 @@ Public Class ViewTrustReportsControl
             [Global].Database.OpenConnection()
 
             BindDocuments([Global].Database)
-        Catch
+        Catch ex As Exception
+            MessageBox.ShowMessage("The list could not be refreshed", MessageBox.Buttons.Yes, ex)
         Finally
             [Global].Database.CloseConnection()
         End Try
