@@ -52,6 +52,7 @@ Namespace Objects
                 SW.Write(xmlContent)
             Catch ex As Exception
                 Trace.WriteLine("Your object could not be saved: " & ex.Message, "error")
+                Return False
             Finally
                 If Not SW Is Nothing Then SW.Close()
             End Try
@@ -165,7 +166,9 @@ Namespace Objects
                     Return Nothing
                 Else
                     Dim str As New MemoryStream(Convert.FromBase64String(sImageData))
-                    Dim bpImage As Drawing.Bitmap = Bitmap.FromStream(str)
+                    Dim srcImage As Image = Bitmap.FromStream(str)
+                    Dim bpImage As New Drawing.Bitmap(srcImage)
+                    srcImage.Dispose()
                     str.Close()
                     Return bpImage
                 End If
