@@ -14,7 +14,7 @@ Public Class Sound
     ''' With flag 0 the call plays synchronously and blocks until the sound finishes. That is
     ''' why it runs on its own thread.
     ''' </summary>
-    Private Declare Function sndPlaySound Lib "winmm.dll" Alias "sndPlaySoundA" (ByVal lpszFileName As String, ByVal uFlags As Long) As Long
+    Private Declare Function sndPlaySound Lib "winmm.dll" Alias "sndPlaySoundA" (ByVal lpszFileName As String, ByVal uFlags As Integer) As Integer
     Private FileName As String = ""
     Private Sub New(ByVal FileName As String)
         Me.FileName = FileName
