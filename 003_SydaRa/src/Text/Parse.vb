@@ -88,12 +88,15 @@ Namespace Text
         ''' </remarks>
         Public Function GetFullUrl(ByVal URLWhereHrefFound As String, ByVal PossibilyRelativeHref As String) As String
             URLWhereHrefFound = URLWhereHrefFound.ToLower
-            PossibilyRelativeHref = PossibilyRelativeHref.ToLower
+            Dim LowerHref As String = PossibilyRelativeHref.ToLower
 
-            If PossibilyRelativeHref.IndexOf("http://") = -1 Then
+            If LowerHref.IndexOf("http://") = -1 AndAlso LowerHref.IndexOf("https://") = -1 Then
                 'Then it's a relative url
                 If PossibilyRelativeHref.StartsWith("/") Then
                     PossibilyRelativeHref = PossibilyRelativeHref.Substring(1)
+                    Dim SiteRoot As String = URLWhereHrefFound.Replace("http://", "")
+                    If SiteRoot.IndexOf("/") <> -1 Then SiteRoot = SiteRoot.Substring(0, SiteRoot.IndexOf("/"))
+                    URLWhereHrefFound = "http://" & SiteRoot
                 End If
                 Dim SrcUrlWithoutHttp As String = URLWhereHrefFound.Replace("http://", "")
                 If SrcUrlWithoutHttp.IndexOf("/") <> -1 Then
@@ -101,7 +104,9 @@ Namespace Text
                 End If
                 While PossibilyRelativeHref.StartsWith("../")
                     PossibilyRelativeHref = PossibilyRelativeHref.Substring(3)
-                    URLWhereHrefFound = URLWhereHrefFound.Substring(0, URLWhereHrefFound.LastIndexOf("/"))
+                    If URLWhereHrefFound.LastIndexOf("/") > URLWhereHrefFound.IndexOf("//") + 1 Then
+                        URLWhereHrefFound = URLWhereHrefFound.Substring(0, URLWhereHrefFound.LastIndexOf("/"))
+                    End If
                 End While
                 ' Path.Combine joins with a backslash on Windows, and Replace turns it into "/".
                 PossibilyRelativeHref = Path.Combine(URLWhereHrefFound, PossibilyRelativeHref).Replace("\", "/")
