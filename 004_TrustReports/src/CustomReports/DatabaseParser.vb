@@ -102,6 +102,16 @@ Namespace CustomReports
         SydaRa.Conversion.ToInteger(Me.TrustGift.Item("TrustGiftID")), _
         Me.FirstGiftForClient1, Me.LastGiftForClient1, _
         Me.FirstGiftForClient2, Me.LastGiftForClient2)
+        ' The flags come back in the trust's own client order, so swap them when Client1 is the
+        ' trust's second client.
+        If SydaRa.Conversion.ToInteger(Trust.Item("ClientID1")) <> SydaRa.Conversion.ToInteger(Client1.Item("PersonID")) Then
+          Dim Swap As Boolean = Me.FirstGiftForClient1
+          Me.FirstGiftForClient1 = Me.FirstGiftForClient2
+          Me.FirstGiftForClient2 = Swap
+          Swap = Me.LastGiftForClient1
+          Me.LastGiftForClient1 = Me.LastGiftForClient2
+          Me.LastGiftForClient2 = Swap
+        End If
 
       End If
 
