@@ -16,6 +16,7 @@ Public Class DocumentDB
   Public Shared Function UpdateDocumentField(ByVal Database As MSAccess, ByVal DocumentType As String, ByVal FieldDesc As String, ByVal FieldValue As String) As DataTable
 
     ' FieldDesc is escaped once here and reused in the lookup and the update's where clause.
+    Dim RawFieldDesc As String = FieldDesc
     FieldDesc = FieldDesc.Replace("'", "''")
 
     Dim Found As Boolean
@@ -36,7 +37,7 @@ Public Class DocumentDB
       Database.RunSQL(du.UpdateSQL)
     Else
       du.AddField("DocumentType", DocumentType)
-      du.AddField("FieldDesc", FieldDesc)
+      du.AddField("FieldDesc", RawFieldDesc)
       Database.RunSQL(du.InsertSQL)
     End If
 
@@ -94,7 +95,7 @@ Public Class DocumentDB
     If DocumentTypeRef <> "" Then sb.Append("DocumentTypeRef='" & Replace(DocumentTypeRef, "'", "''") & "'")
     ' An unset Date equals Nothing, meaning no bound on that side.
     If WhenCreatedStart <> Nothing Then sb.Append("WhenCreated>=#" & WhenCreatedStart.ToString("d MMM yyyy") & "#")
-    If WhenCreatedEnd <> Nothing Then sb.Append("WhenCreated<=#" & WhenCreatedEnd.ToString("d MMM yyyy") & "#")
+    If WhenCreatedEnd <> Nothing Then sb.Append("WhenCreated<#" & WhenCreatedEnd.Date.AddDays(1).ToString("d MMM yyyy") & "#")
 
     If sb.Length > 0 Then strSql &= " where " & sb.ToString
     strSql &= "order by FileName"
