@@ -264,9 +264,13 @@ Public Class PersonDB
         Dim FirstName As String = ""
         Dim LastName As String = ""
         SearchString = Trim(SearchString)
-        ' Replace runs once, so only pairs of spaces collapse. "a   b" keeps two spaces, splits
-        ' into three parts and is treated as one term.
-        SearchString = SearchString.Replace(",", " ").Replace(".", " ").Replace("  ", " ")
+        ' Runs of spaces collapse to one and the ends are trimmed again, so "a   b" splits into
+        ' two parts.
+        SearchString = SearchString.Replace(",", " ").Replace(".", " ")
+        Do While SearchString.Contains("  ")
+            SearchString = SearchString.Replace("  ", " ")
+        Loop
+        SearchString = Trim(SearchString)
 
         Dim SplitChar() As Char = New Char() {" "c}
         Dim SearchParts() As String = SearchString.Split(SplitChar)
