@@ -16,12 +16,12 @@ Public Class TrustDB
     End Function
 
     ''' <summary>
-    ''' Decrypts in place with no fallback. A value that fails to decrypt stops the loop, and
-    ''' the earlier rows stay changed.
+    ''' Decrypts in place. A value that fails to decrypt keeps its stored text, as in
+    ''' ParseTrustName.
     ''' </summary>
     Public Shared Sub ParseTrustNames(ByRef DT As DataTable)
         For Each DR As DataRow In DT.Rows
-            DR("Name") = Crypt.Decrypt(ToText(DR("Name")))
+            DR("Name") = ParseTrustName(DR)
         Next
     End Sub
 
@@ -143,7 +143,7 @@ Public Class TrustDB
                     ' prefix test ignores case, but Replace is case-sensitive and removes
                     ' every occurrence of the surname.
                     Dim Surname As String = Client1.Substring(0, Pos)  'Assume that surname is the text up until the first space
-                    If Client2.ToLower.StartsWith(Surname.ToLower) Then
+                    If Client2.ToLower.StartsWith(Surname.ToLower + " ") Then
                         Return Surname + ", " + Client1.Replace(Surname, "").Trim + " & " + Client2.Replace(Surname, "").Trim
                     End If
                 End If
@@ -185,6 +185,7 @@ Public Class TrustDB
 
         'Unencrypt all the names
         ParseTrustNames(DT)
+        DT.DefaultView.Sort = "Name"
 
         'Apply any content filters
         If TrustContent <> "" Then DT.DefaultView.RowFilter = "Name like '" + TrustContent.Replace("'", "''") + "%'"
@@ -201,7 +202,8 @@ Public Class TrustDB
         Dim DR As DataRow
         Dim Trusts As DataTable = SearchTrusts(Database, IncludeDeletedTrusts, TrustContent, "")
         Dim Str As String = ""
-        For Each DR In Trusts.Rows
+        For Each DRV As DataRowView In Trusts.DefaultView
+            DR = DRV.Row
             Str += ToText(DR("TrustID")) + ","
         Next
         ' Drops the trailing comma. No matches give an empty string.
@@ -525,19 +527,19 @@ Public Class TrustDB
         WhenYearEnd = WhenYearEnd.Date.AddDays(1).AddSeconds(-1)
 
         ' The window runs from WhenYearEnd less one year plus one day through the last second
-        ' of WhenYearEnd. The lower bound is exclusive and the upper inclusive. Person1 shares
+        ' of WhenYearEnd. Both bounds are inclusive. Person1 shares
         ' are summed where the person is ClientID1 and Person2 shares where they are
         ' ClientID2, across all non-deleted trusts.
         SQL = "select sum(ItemValueForPerson1) from TrustGift inner join Trust on TrustGift.TrustID=Trust.TrustID "
         SQL += "where Trust.ClientID1=" + CStr(PersonID) + " and Trust.Deleted=False "
         SQL += "and TrustGift.WhenCreated <=#" + WhenYearEnd.ToString("d MMM yyyy H:mm:ss") + "# "
-        SQL += "and TrustGift.WhenCreated >#" + WhenYearStart.ToString("d MMM yyyy H:mm:ss") + "#"
+        SQL += "and TrustGift.WhenCreated >=#" + WhenYearStart.ToString("d MMM yyyy H:mm:ss") + "#"
         Result += ToDouble(Database.GetScalar(SQL))
 
         SQL = "select sum(ItemValueForPerson2) from TrustGift inner join Trust on TrustGift.TrustID=Trust.TrustID "
         SQL += "where Trust.ClientID2=" + CStr(PersonID) + " and Trust.Deleted=False "
         SQL += "and TrustGift.WhenCreated <=#" + WhenYearEnd.ToString("d MMM yyyy H:mm:ss") + "# "
-        SQL += "and TrustGift.WhenCreated >#" + WhenYearStart.ToString("d MMM yyyy H:mm:ss") + "#"
+        SQL += "and TrustGift.WhenCreated >=#" + WhenYearStart.ToString("d MMM yyyy H:mm:ss") + "#"
         Result += ToDouble(Database.GetScalar(SQL))
 
         Return Result
