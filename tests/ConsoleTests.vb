@@ -79,10 +79,17 @@ Public Class ConsoleTests
         Connect()
         Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
         AddHouse(TrustID)
+        TM.Database.OpenConnection()
+        TrustsDB.TrustDB.AddGift(TM.Database, TrustID, "Gift", Date.Today, 1000, 0)
+        TM.Database.CloseConnection()
         Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
             CallPrivate(Main, "EditTrust", TrustID, 0)
-            Click(OpenForm(Of EditTrustForm).CtlTrustItems.BtnPrintTransactions)
+            Dim Items As EditTrustItemsControl = OpenForm(Of EditTrustForm).CtlTrustItems
+            Click(Items.BtnPrintTransactions)
             Assert.Empty(D.Messages)
+            ' Deleting a gift is a change to be saved.
+            CType(Items.DGGifts.DataSource, DataTable).Rows(0).Delete()
+            Assert.False(Items.IsSaved)
         End Using
         Dim FileName As String = CStr(Query("select FileName from Document")(0)(0))
         Dim Text As String = File.ReadAllText(ReportsDB.CreateDocumentPath(TrustID, FileName))

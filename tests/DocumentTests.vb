@@ -21,7 +21,7 @@ Public Class DocumentTests
         PlaceDefaultTemplates()
         TM.CopyDocumentTemplates(False)
         Dim Method As String = ""
-        Dim UnsavedAfterBinding As Boolean
+        Dim UnsavedAfterBinding, StayedOpen As Boolean
         Dim Edit As Action(Of Form) = Sub(F As Form)
                                           Dim Editor As CustomReports.ViewDocumentsForm = CType(F, CustomReports.ViewDocumentsForm)
                                           Editor.MMSave.PerformClick()
@@ -39,15 +39,20 @@ Public Class DocumentTests
                                           ' The bookmark still selected stays with this precedent when another is opened.
                                           Editor.MMOpen.MenuItems.Cast(Of MenuItem).First(Function(M) M.Text = "Gift Letter").PerformClick()
                                           Editor.MMSave.PerformClick()
+                                          ' Cancel at the save prompt keeps the editor open; No then closes it.
+                                          Editor.TxtDescription.Text = "Draft"
+                                          Editor.MMExit.PerformClick()
+                                          StayedOpen = Editor.DialogResult = DialogResult.None
                                           Editor.MMExit.PerformClick()
                                       End Sub
-        Using D As New Dialogs(Sub(F As Form) F.Close(), Edit), Main As ConsoleForm2 = OpenConsole()
+        Using D As New Dialogs(Sub(F As Form) F.Close(), Edit, Sub(F As Form) F.Close(), Dialogs.Press("BtnCanc"), Dialogs.Press("BtnNo")), Main As ConsoleForm2 = OpenConsole()
             DocumentsMenu(Main, "Create a new document precedent...")
-            Assert.Equal({"[Microsoft Word Required]", "[Invalid Data]"}, D.Messages)
+            Assert.Equal({"[Microsoft Word Required]", "[Invalid Data]", "Save changes?", "Save changes?"}, D.Messages)
             Dim Entries As IEnumerable(Of MenuItem) = Main.MIDocuments.MenuItems.Cast(Of MenuItem)
             Assert.Contains(Entries.Concat(Entries.SelectMany(Function(M) M.MenuItems.Cast(Of MenuItem)())), Function(M) M.Text = "Deed of Gift")
         End Using
         Assert.True(UnsavedAfterBinding)
+        Assert.True(StayedOpen)
         Dim Saved As WordDocument = WordDocument.Create(Path.Combine(WordDocument.TemplateDirectory.FullName, "Deed of Gift.tmt"))
         Dim Bound As WordDocument.BookmarkBinding = Saved.Client1Document.BookMarkBindings.Cast(Of WordDocument.BookmarkBinding).Single()
         Assert.Equal("GiftValue", Bound.BookmarkName)

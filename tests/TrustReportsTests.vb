@@ -142,6 +142,10 @@ Public Class TrustReportsTests
         Dim ForBob As New DatabaseParser(Trust, Person(BobID), Person(AnnID), Gift, New Date(2025, 3, 1), "Lee & Co", "")
         ForBob.BindData(Db)
         Assert.Equal({"$10,000.00", "$113,000.00", "$103,000.00"}, {ForBob.Client1GiftValue, ForBob.Client1AmountOwing, ForBob.Client2AmountOwing})
+        ' Bob's first gift, Ann giving nothing: the first-gift flags follow him too.
+        Dim BobsFirst As New DatabaseParser(Trust, Person(BobID), Person(AnnID), TrustDB.GetGift(Db, TrustDB.AddGift(Db, TrustID, "Bob's gift", New Date(2024, 1, 10), 0, 1000)), New Date(2024, 1, 10), "Lee & Co", "")
+        BobsFirst.BindData(Db)
+        Assert.Equal({"Y", "N"}, {BobsFirst.GiftFirstClient1, BobsFirst.GiftFirstClient2})
 
         ' Without a gift, the gift fields are empty and the rest still bind.
         Dim NoGift As New DatabaseParser(Trust, Person(AnnID), Nothing, Nothing, Date.Today, "Lee & Co", "")

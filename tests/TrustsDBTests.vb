@@ -29,6 +29,7 @@ Public Class TrustsDBTests
         Assert.Equal("2 Low Rd", Ann("Street"))
         Assert.Equal(New Date(1950, 2, 3), Ann("BirthDate"))
         Assert.Equal(CStr(AnnID), PersonDB.SearchPersonStr(Db, "ann lee", False))
+        Assert.Equal(CStr(AnnID), PersonDB.SearchPersonStr(Db, "Lee, Ann.", False))
         Assert.Single(PersonDB.GetClientsWithNoTrusts(Db).Rows)
     End Sub
 
@@ -51,11 +52,16 @@ Public Class TrustsDBTests
 
         TrustDB.AddPerson(Db, TrustID, AddPerson("Tom", "Trustee"), PersonDB.PersonTypes.Trustee)
         Assert.Equal("Trustee Tom", PersonDB.GetPeopleInTrust(Db, TrustID, PersonDB.PersonTypes.Trustee).Rows(0)("DisplayName"))
+
+        ' Clients share a surname only when it is the whole of the second's.
+        Dim Clients As New TrustDB.TrustInfo With {.Client1FirstName = "Ann", .Client1LastName = "Lee", .Client2FirstName = "Bob", .Client2LastName = "Leeson"}
+        Assert.Equal("Lee Ann, Leeson Bob", Clients.ClientDescription)
     End Sub
 
     <Fact>
     Public Sub ItemsAndGiftsGridsSaveThroughTheirAdapters()
-        Dim TrustID As Integer = AddTrust("Lee Family Trust", AddPerson("Ann", "Lee"))
+        Dim AnnID As Integer = AddPerson("Ann", "Lee")
+        Dim TrustID As Integer = AddTrust("Lee Family Trust", AnnID)
         Dim Items As DataTable = Nothing, Gifts As DataTable = Nothing
         Dim ItemsAdapter As OleDb.OleDbDataAdapter = Nothing, GiftsAdapter As OleDb.OleDbDataAdapter = Nothing
 
@@ -80,6 +86,8 @@ Public Class TrustsDBTests
         Assert.Equal({15000.0, 0.0}, {Person1, Person2})
         TrustDB.LoadTotalGiftValue(Db, TrustID, Person1, Person2, New Date(2024, 3, 1), 0)
         Assert.Equal(10000.0, Person1)
+        ' The gifting year counts from midnight of its first day.
+        Assert.Equal(10000.0, TrustDB.GetTotalGiftsMadeByPersonThisYear(Db, AnnID, New Date(2025, 1, 31)))
 
         Dim Recent As DataRow = TrustDB.GetRecentTrusts(Db).Rows(0)
         Assert.Equal({25000.0, 15000.0}, {Recent("TotalItemValue"), Recent("TotalGiftValue")})
