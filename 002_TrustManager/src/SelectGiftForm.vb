@@ -105,12 +105,12 @@ Public Class SelectGiftForm
             ' The Tag holds TrustGiftID, which is read back when a gift is picked.
             lvi.Tag = Conversion.ToInteger(nrow.Item("TrustGiftID"))
             lvi.SubItems.Add(Conversion.ToText(nrow.Item("ItemDescription")))
-            lvi.SubItems.Add(CType(Conversion.ToDouble(nrow.Item("ItemValueForPerson1")), Double).ToString("$#,##0.00"))
+            lvi.SubItems.Add(Conversion.ToDouble(nrow.Item("ItemValueForPerson1")).ToString("$#,##0.00"))
 
             ' This subitem is added only when the second column exists, so the row matches the
             ' columns.
             If dr2 IsNot Nothing Then
-                lvi.SubItems.Add(CType(Conversion.ToDouble(nrow.Item("ItemValueForPerson2")), Double).ToString("$#,##0.00"))
+                lvi.SubItems.Add(Conversion.ToDouble(nrow.Item("ItemValueForPerson2")).ToString("$#,##0.00"))
             End If
 
             LstGifts.Items.Add(lvi)
