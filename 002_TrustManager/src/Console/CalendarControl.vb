@@ -199,7 +199,7 @@ Public Class CalendarControl
     Private Sub BindDay(ByVal Day As Date, ByVal Rows As ArrayList)
         Dim Tree As SydaRaTree = CType(DayTrees(Day), SydaRaTree)
         Dim Lines As New System.Text.StringBuilder
-        ClearTree(Tree)
+        Tree.RemoveItems()
         For Each DR As DataRow In Rows
             Dim Line As String = TaskText(DR)
             Dim Item As TreeItem = Tree.NewItem(Line, SydaRa.Conversion.ToInteger(DR("CalendarID")), Skin.LabelStyle.Styles.INFO, False)
@@ -294,17 +294,6 @@ Public Class CalendarControl
         Next
         DayCells.Clear()
         DayTrees.Clear()
-    End Sub
-
-    Private Sub ClearTree(ByVal Tree As SydaRaTree)
-        Dim Items As New ArrayList
-        For Each C As Control In Tree.Controls
-            Items.Add(C)
-        Next
-        Tree.RemoveItems()
-        For Each C As Control In Items
-            C.Dispose()
-        Next
     End Sub
 
     ''' <summary>
