@@ -142,10 +142,8 @@ Public Class ProgramTests
         File.WriteAllText(Database, "in use")
         Installer.Install(New Hashtable)
         Assert.Equal("in use", File.ReadAllText(Database))
-        ' The installer leaves its install log's listeners behind: the folder is deleted after the test.
-        While Trace.Listeners.Count > Listeners
-            Trace.Listeners.RemoveAt(Listeners)
-        End While
+        ' The install log's listener is taken off again with its file closed.
+        Assert.Equal(Listeners, Trace.Listeners.Count)
     End Sub
 
 End Class
