@@ -10,7 +10,7 @@ Namespace DBInspector
     <Serializable()> Public Class MSSqlInspector
         Inherits BaseInspector
 
-        Private ReplaceCreateOrAlertPrefixPattern As String = "^(create|alter)"
+        Private ReplaceCreateOrAlterPrefixPattern As String = "^(create|alter)"
 
 #Region " Properties "
         Public Overrides ReadOnly Property DBProvider() As DBEntities.DBProviders
@@ -98,7 +98,7 @@ Namespace DBInspector
 
                         'If they are almost identicle, the only exception Is that the source uses 'create' and the destination uses 'alter', 
                         'this is ok. Return nothing
-                        If Trim(Regex.Replace(SourceSql, ReplaceCreateOrAlertPrefixPattern, "")) = Trim(Regex.Replace(DestinationSql, ReplaceCreateOrAlertPrefixPattern, "")) Then
+                        If Trim(Regex.Replace(SourceSql, ReplaceCreateOrAlterPrefixPattern, "")) = Trim(Regex.Replace(DestinationSql, ReplaceCreateOrAlterPrefixPattern, "")) Then
                             DestinationModified = False
                         Else
                             DestinationModified = True
@@ -383,7 +383,7 @@ Namespace DBInspector
 
                         'If they are almost identical, the only exception is that the source uses 'create' and the destination uses 'alter', 
                         'this is ok. Return nothing
-                        If Trim(Regex.Replace(SourceViewContent, ReplaceCreateOrAlertPrefixPattern, "", RegexOptions.IgnoreCase)) = Trim(Regex.Replace(DestinationViewContent, ReplaceCreateOrAlertPrefixPattern, "")) Then
+                        If Trim(Regex.Replace(SourceViewContent, ReplaceCreateOrAlterPrefixPattern, "", RegexOptions.IgnoreCase)) = Trim(Regex.Replace(DestinationViewContent, ReplaceCreateOrAlterPrefixPattern, "")) Then
                             SourceViewIsModified = False
                         Else
                             SourceViewIsModified = True
