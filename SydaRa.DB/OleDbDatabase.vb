@@ -10,9 +10,9 @@ Public MustInherit Class OleDbDatabase
 
     ''-------------------------------------------------------------------------------
     ''' <summary>
-    ''' Creates if necessary and opens the connection to the underlying database
+    ''' Creates if necessary the connection to the underlying database. OpenConnection opens it.
     ''' </summary>
-    ''' <returns>An open database connection</returns>
+    ''' <returns>The database connection, open or closed</returns>
     ''' <remarks> </remarks>
     ''-------------------------------------------------------------------------------
     Public Overrides Function DBConn() As Data.IDbConnection
