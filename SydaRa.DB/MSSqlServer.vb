@@ -487,11 +487,8 @@ Public Class MSSqlServer : Inherits BaseDatabase
                 If DT = Nothing Then
                     Return "NULL"
                 Else
-                    ' Writes an ISO-like date with a 24-hour clock in the invariant culture. The
-                    ' next line shortens any "a.m." or "p.m." to "am" and
-                    ' "pm".
-                    Dim tempdate As String = "'" & DT.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
-                    Return tempdate.Replace("a.m.", "am").Replace("p.m.", "pm")
+                    ' Writes an ISO-like date with a 24-hour clock in the invariant culture.
+                    Return "'" & DT.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 End If
             Case DBInspector.DBEntities.ColumnTypes.money, DBInspector.DBEntities.ColumnTypes.decimal, DBInspector.DBEntities.ColumnTypes.real
                 Return Conversion.ToDouble(FieldValue).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
