@@ -85,6 +85,12 @@ Namespace CustomReports
           ' this object's Client1/Client2, in reverse in the else branch.
           Me.CurrentGiftValueForClient1 = SydaRa.Conversion.ToDouble(Me.TrustGift.Item("ItemValueForPerson1"))
           Me.CurrentGiftValueForClient2 = SydaRa.Conversion.ToDouble(Me.TrustGift.Item("ItemValueForPerson2"))
+
+          ' first/last gift
+          TrustsDB.TrustDB.LoadFirstOrLastGifting(Database, TrustID, _
+          SydaRa.Conversion.ToInteger(Me.TrustGift.Item("TrustGiftID")), _
+          Me.FirstGiftForClient1, Me.LastGiftForClient1, _
+          Me.FirstGiftForClient2, Me.LastGiftForClient2)
         Else
 
           TrustsDB.TrustDB.LoadTotalItemValue(Database, TrustID, _
@@ -95,22 +101,11 @@ Namespace CustomReports
 
           Me.CurrentGiftValueForClient1 = SydaRa.Conversion.ToDouble(Me.TrustGift.Item("ItemValueForPerson2"))
           Me.CurrentGiftValueForClient2 = SydaRa.Conversion.ToDouble(Me.TrustGift.Item("ItemValueForPerson1"))
-        End If
 
-        ' first/last gift
-        TrustsDB.TrustDB.LoadFirstOrLastGifting(Database, TrustID, _
-        SydaRa.Conversion.ToInteger(Me.TrustGift.Item("TrustGiftID")), _
-        Me.FirstGiftForClient1, Me.LastGiftForClient1, _
-        Me.FirstGiftForClient2, Me.LastGiftForClient2)
-        ' The flags come back in the trust's own client order, so swap them when Client1 is the
-        ' trust's second client.
-        If SydaRa.Conversion.ToInteger(Trust.Item("ClientID1")) <> SydaRa.Conversion.ToInteger(Client1.Item("PersonID")) Then
-          Dim Swap As Boolean = Me.FirstGiftForClient1
-          Me.FirstGiftForClient1 = Me.FirstGiftForClient2
-          Me.FirstGiftForClient2 = Swap
-          Swap = Me.LastGiftForClient1
-          Me.LastGiftForClient1 = Me.LastGiftForClient2
-          Me.LastGiftForClient2 = Swap
+          TrustsDB.TrustDB.LoadFirstOrLastGifting(Database, TrustID, _
+          SydaRa.Conversion.ToInteger(Me.TrustGift.Item("TrustGiftID")), _
+          Me.FirstGiftForClient2, Me.LastGiftForClient2, _
+          Me.FirstGiftForClient1, Me.LastGiftForClient1)
         End If
 
       End If
