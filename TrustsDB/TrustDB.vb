@@ -199,12 +199,10 @@ Public Class TrustDB
     ByVal Database As SydaRa.DB.MSAccess, _
     Optional ByVal IncludeDeletedTrusts As Boolean = False, _
     Optional ByVal TrustContent As String = "") As String
-        Dim DR As DataRow
         Dim Trusts As DataTable = SearchTrusts(Database, IncludeDeletedTrusts, TrustContent, "")
         Dim Str As String = ""
         For Each DRV As DataRowView In Trusts.DefaultView
-            DR = DRV.Row
-            Str += ToText(DR("TrustID")) + ","
+            Str += ToText(DRV("TrustID")) + ","
         Next
         ' Drops the trailing comma. No matches give an empty string.
         Return Str.TrimEnd(","c)
