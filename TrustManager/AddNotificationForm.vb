@@ -74,7 +74,7 @@ Public Class AddNotificationForm
         Try
 
             TrustID = Conversion.ToInteger(dr("TrustID"))
-            Admin.SetDropDown(DrpTrusts, Conversion.ToInteger(dr("TrustID")))
+            Admin.SetDropDown(DrpTrusts, TrustID)
             Admin.SetDropDown(DrpTypes, Conversion.ToText(dr("AlertItemRef")))
             AlertItemRef = Conversion.ToText(dr("AlertItemRef"))
             TxtFreeText.Text = Conversion.ToText(dr("Notes"))
