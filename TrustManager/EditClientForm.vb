@@ -498,8 +498,9 @@ Public Class EditClientForm : Inherits BaseForm
 
   Private Sub BtnCreateTrust_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCreateTrust.Click
     Try
-      ' A new trust needs the person saved first, so PersonID refers to a stored record.
-      If Not IsSaved Then
+      ' A new trust needs the person saved first, so PersonID refers to a stored record. A new
+      ' client is not yet stored, even while nothing has been typed.
+      If Not IsSaved Or PersonID = 0 Then
 
         ' Save the current client before creating the trust
         Select Case MessageBox.ShowMessage("You must save your changes before creating a new trust. Save now?", MessageBox.Buttons.YesNo, Nothing)

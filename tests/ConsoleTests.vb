@@ -33,12 +33,16 @@ Public Class ConsoleTests
     Public Sub NewClientIsCheckedSavedGivenAnAddressAndATrust()
         Connect()
         Dim Bob As Integer = AddPerson("Bob", "Ng")
-        Using D As New Dialogs(Dialogs.Press("BtnOK"), Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
+        Using D As New Dialogs(Dialogs.Press("BtnNo"), Dialogs.Press("BtnOK"), Dialogs.Press("BtnOK")), Main As ConsoleForm2 = OpenConsole()
             Main.MMNewCustomer.PerformClick()
             Dim Client As EditClientForm = OpenForm(Of EditClientForm)()
+            ' An untouched new client is not stored yet, so a trust asks for a save first.
+            Client.BtnCreateTrust.PerformClick()
+            Assert.StartsWith("You must save your changes", D.Messages.Single())
+            Assert.Null(OpenForm(Of EditTrustForm))
             Client.BtnSave.PerformClick()
-            Assert.Contains("Please specify a first name", D.Messages(0))
-            Assert.Contains("The address of this client is required", D.Messages(0))
+            Assert.Contains("Please specify a first name", D.Messages(1))
+            Assert.Contains("The address of this client is required", D.Messages(1))
 
             Client.TxtFirstName.Text = "Ann"
             Client.TxtLastName.Text = "Lee"
@@ -46,7 +50,7 @@ Public Class ConsoleTests
             ClickLink(Client.BtnCopyAddress)
             Assert.Equal("5 High St", Client.TxtStreet.Text)
             Client.BtnCreateTrust.PerformClick()
-            Assert.Equal(2, D.Messages.Count)
+            Assert.Equal(3, D.Messages.Count)
         End Using
         Dim Ann As DataRow = Query("select * from Person where LastName='Lee'")(0)
         Assert.Equal("Auckland", CStr(Ann("City")))
