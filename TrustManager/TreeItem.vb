@@ -157,16 +157,15 @@ Public Class TreeItem
     End Sub
 
     ''' <summary>
-    ''' Handles the label's MouseUp despite its name. A single left release raises both ItemClick
-    ''' and ItemDoubleClick. CurrentItem is set for any button, outside the Try, so ParentTree must
-    ''' be set first.
+    ''' Handles the label's MouseUp despite its name. A left release raises ItemClick; the label's
+    ''' DoubleClick raises ItemDoubleClick. CurrentItem is set for any button, outside the Try, so
+    ''' ParentTree must be set first.
     ''' </summary>
     Private Sub TreeItem_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LblText.MouseUp
         Me.ParentTree.CurrentItem = Me
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 RaiseEvent ItemClick(Me, e)
-                RaiseEvent ItemDoubleClick(Me, e)
             End If
         Catch ex As Exception
             Trace.WriteLine(ex.ToString)

@@ -23,10 +23,21 @@ Public Class CalendarTests
         TM.Database.OpenConnection()
         TrustsDB.CalendarDB.DeleteItem(TM.Database, Deleted)
         TM.Database.CloseConnection()
-        Using D As New Dialogs, Main As ConsoleForm2 = OpenConsole()
+        Dim Opened As New List(Of String)
+        Dim Note As Action(Of Form) = Sub(F As Form)
+                                          Opened.Add(F.GetType().Name)
+                                          F.Close()
+                                      End Sub
+        Using D As New Dialogs(Note), Main As ConsoleForm2 = OpenConsole()
             Main.TBCalendar.PerformClick()
             Click(Main.CtlSearchCalendar.BtnNextNotification)
             Assert.Equal("1 March 2030 to 1 April 2030", Main.CtlCalendar.LblTitle.Text)
+            ' A click on a task opens nothing; a double click opens it once.
+            Dim Item As TreeItem = CType(Main.CtlCalendar.Controls.Find("TreeItem", True).Single(), TreeItem)
+            Raise(Item.LblText, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Empty(Opened)
+            Raise(Item.LblText, "OnDoubleClick", EventArgs.Empty)
+            Assert.Equal({"AddNotificationForm"}, Opened)
 
             Main.CtlSearchCalendar.DTPCalendarStartDate.Value = New Date(2030, 2, 1)
             Main.CtlSearchCalendar.DTPCalendarEndDate.Value = New Date(2030, 1, 1)
