@@ -173,8 +173,8 @@ Public MustInherit Class OleDbDatabase
             coltype = System.Enum.Parse(GetType(MSAccessColumnTypes), CStr(hs(dc.ColumnName)))
 
             Dim dbu_type As New ColumnTypes
-            ' The cast keeps the number, not the name. For example, DBTYPE_I4 = 11 becomes
-            ' bigint and DBTYPE_I2 = 13 becomes int.
+            ' The cast keeps the number, not the name, so each member carries the value of its
+            ' ColumnTypes match. For example, DBTYPE_I4 = 13 becomes int.
             dbu_type = CType(coltype, ColumnTypes)
 
             ' A column counts as a key only if FillSchema placed it in PrimaryKey, which is

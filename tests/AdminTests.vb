@@ -53,6 +53,14 @@ Public Class AdminTests
         Old.RunSQL("drop table Calendar")
         Old.RunSQL("create table Calendar (CalendarID INTEGER PRIMARY KEY AUTOINCREMENT, TrustID INT, AlertItemRef TEXT(50), Notes TEXT, WhenOccurs DATETIME)")
         Old.RunSQL("insert into Calendar (TrustID, Notes) values (1, 'kept')")
+        ' Access column types are read as the same sizes on the common scale, in name order.
+        Old.RunSQL("create table Sizes (Single REAL, Small SMALLINT, Tiny BYTE, Whole INT, Wide DOUBLE)")
+        Dim Types As New List(Of String)
+        For Each C As SydaRa.DB.DBInspector.DBEntities.Column In Old.db_GetColumns("Sizes")
+            Types.Add(C.SQLColumnType.ToString)
+        Next
+        Assert.Equal({"real", "smallint", "tinyint", "int", "float"}, Types)
+        Old.RunSQL("drop table Sizes")
         TrustsDB.SettingsDB.UpdateSetting(Old, TrustsDB.SettingsDB.SettingNames.ApplicationVersion, "0.9")
         Old.Dispose()
         For Each Template As String In Directory.GetFiles(Path.Combine(InstallFolder(), "Data"), "TrustManagerSchema.*")
