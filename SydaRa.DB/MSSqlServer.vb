@@ -508,6 +508,12 @@ Public Class MSSqlServer : Inherits BaseDatabase
                 Else
                     Return Conversion.ToInteger(FieldValue).ToString
                 End If
+            Case DBInspector.DBEntities.ColumnTypes.uniqueidentifier
+                If FieldValue = "" Then
+                    Return "NULL"
+                Else
+                    Return "'" & FieldValue & "'"
+                End If
             Case Else
                 If FieldValue = "" Then
                     Return "NULL"

@@ -265,7 +265,7 @@ Public Class MySql
                 Return FieldValue
 
             Case DBInspector.DBEntities.ColumnTypes.uniqueidentifier
-                Return FieldValue
+                Return "'" & FieldValue & "'"
 
             Case DBInspector.DBEntities.ColumnTypes.varbinary
                 Return FieldValue
@@ -515,7 +515,7 @@ Public Class ODBCDatabase
                 Return FieldValue
 
             Case DBInspector.DBEntities.ColumnTypes.uniqueidentifier
-                Return FieldValue
+                Return "'" & FieldValue & "'"
 
             Case DBInspector.DBEntities.ColumnTypes.varbinary
                 Return FieldValue
