@@ -83,6 +83,7 @@ Public Class SydaRaTests
     Public Sub ParseReadsAttributesAndUrls()
         Assert.Equal("red", Text.Parse.GetCSSAttribute("color", "width:5px;color:red"))
         Assert.Equal("", Text.Parse.GetCSSAttribute("color", "width:5px"))
+        Assert.Equal("12px", Text.Parse.GetCSSAttribute("font-size", "color:red;font-size:12px"))
         Assert.Equal("main", Text.Parse.GetHTMLAttribute("id", "<div id=""main"" class=x>"))
         Assert.Equal("http://www.example.com/contact.html", Text.Parse.GetFullUrl("www.example.com/docs/index.html", "../contact.html"))
     End Sub

@@ -17,11 +17,11 @@ Namespace Text
             If CssStyle.IndexOf("{"c) <> -1 Or CssStyle.IndexOf("}"c) <> -1 Then Throw New Exception("The style tag parameter appears to be a complete CSS style.  Please pass only the style details stored between the {...} tags of the style you wish to parse")
 
             ' Example: AttributeName "color" on "width:5px;color:red" returns "red". AttributeName
-            ' goes into the pattern unescaped and also names a group, so it must be a valid group
-            ' name ("font-size" makes Regex throw). Because of [^:]*, "border" also matches
-            ' "border-width". The greedy prefix makes the last match win.
-            Dim pattern As String = "(?<pre>.*(;|\s|^))" + AttributeName + "[^:]*:(?<" + AttributeName + ">[^;]+)(;|$)(?<post>.*)"
-            Dim replace As String = "${" + AttributeName + "}"
+            ' goes into the pattern unescaped, and the value has a group of its own, so
+            ' "font-size" works too. Because of [^:]*, "border" also matches "border-width". The
+            ' greedy prefix makes the last match win.
+            Dim pattern As String = "(?<pre>.*(;|\s|^))" + AttributeName + "[^:]*:(?<value>[^;]+)(;|$)(?<post>.*)"
+            Dim replace As String = "${value}"
             ' With no match Regex.Replace returns the input unchanged, which the next check treats
             ' as not found.
             Dim AttributeValue As String = Regex.Replace(CssStyle, pattern, replace)
