@@ -46,16 +46,16 @@ Public Class SystemTray
     End Sub
 
     <STAThread()> Shared Sub Main()
-        ' More than one process by this name means another instance is running. This one exits
-        ' only if a control is found for that instance's main window. Otherwise it goes on and
-        ' creates its own tray icon.
+        ' More than one process by this name means another instance is running, so this one exits
+        ' without a tray icon of its own. It first shows that instance's main window if a control
+        ' is found for it.
         If Process.GetProcessesByName("TrustManager").Length > 1 Then
             Dim p As Process = Process.GetProcessesByName("TrustManager")(0)
             Dim c As Control = Control.FromHandle(p.MainWindowHandle)
             If Not c Is Nothing Then
                 c.Show()
-                Exit Sub
             End If
+            Exit Sub
         End If
         Dim st As New SystemTray
         ' If Initialise returns False, the program ends before any tray icon is created.
